@@ -1,0 +1,54 @@
+Public Class clsHOTKEY
+  Private Const WM_USER As Integer = &H400I
+  Private Const WM_HOTKEY = &H312I
+  Private colID As New ArrayList
+  Private ptrFORM As IntPtr
+
+  Enum enmキー
+    MOD_ALT = &H1I
+    MOD_CONTROL = &H2I
+    MOD_SHIFT = &H4I
+    MOD_WIN = &H8I
+    WM_HOTKEY = 786I
+  End Enum
+
+  Private Declare Function RegisterHotKey Lib "user32" (ByVal hwnd As IntPtr, ByVal id As Integer, ByVal fsModifiers As Integer, ByVal vk As Windows.Forms.Keys) As Integer
+  Private Declare Function UnregisterHotKey Lib "user32" (ByVal hwnd As IntPtr, ByVal id As Integer) As Integer
+  
+  Public WriteOnly Property FORM_HANDLE() As Object
+    Set(ByVal Value As Object)
+      ptrFORM = CType(Value, IntPtr)
+    End Set
+  End Property
+
+  Public Sub RegistKEY(ByVal intKEY As enmキー, ByVal vkキー As System.Windows.Forms.Keys)
+    ' IDs start at WM_USER + 1 (&H401) and count up, and the list is never cleared, so every
+    ' registration gets a new ID.
+    colID.Add(colID.Count + WM_USER + 1)
+    RegisterHotKey(ptrFORM, CType(colID(colID.Count - 1), Integer), intKEY, vkキー)
+  End Sub
+
+  Public Sub UnRegistKEY()
+    For i As Integer = 0I To colID.Count - 1I
+      UnregisterHotKey(ptrFORM, CType(colID(i), Integer))
+    Next
+  End Sub
+
+  ''' <summary>
+  ''' Returns -1 for other messages, otherwise the hotkey's index in registration order.
+  ''' </summary>
+  Public Function WndProc(ByRef m As Windows.Forms.Message) As Integer
+    If m.Msg <> WM_HOTKEY Then
+      Return -1I
+    End If
+    ' m is ByRef, so the caller sees message 0 once a hotkey is handled here.
+    m.Msg = &H0I
+
+    For i As Integer = 0I To colID.Count - 1I
+      If m.WParam.ToInt32 = colID.Item(i) Then
+        Return i
+      End If
+    Next
+  End Function
+
+End Class
