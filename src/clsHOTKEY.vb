@@ -12,6 +12,15 @@ Public Class clsHOTKEY
     WM_HOTKEY = 786I
   End Enum
 
+  ' WndProc's return value: the index of the hotkey in registration order.
+  Enum rtn
+    再生
+    一時停止
+    中止
+    前行
+    次行
+  End Enum
+
   Private Declare Function RegisterHotKey Lib "user32" (ByVal hwnd As IntPtr, ByVal id As Integer, ByVal fsModifiers As Integer, ByVal vk As Windows.Forms.Keys) As Integer
   Private Declare Function UnregisterHotKey Lib "user32" (ByVal hwnd As IntPtr, ByVal id As Integer) As Integer
   

@@ -14,6 +14,7 @@ Public Class clsSTKINT
     Private col原文 As ArrayList
     Private col改文 As ArrayList
     Private col場所 As ArrayList
+    Private Const str抑揚 As String = "'/"   ' 抑揚記号
 
     '-------------------------------------------------------------------------------
     ' 分割オブジェクト
@@ -165,6 +166,73 @@ Public Class clsSTKINT
         アクセント追加(lngIDX, True)
         bolCHG = (s文 <> objSEP(lngIDX))
 
+    End Sub
+
+
+    '-------------------------------------------------------------------------------
+    ' 関数名  : アクセント追加    : 単語の抑揚記号を外す、または発音どおりに入れる
+    ' 機能    : 発音は読み一文字ごとの空白と、その位置に入る抑揚記号からなる
+    ' 返り値  :
+    '-------------------------------------------------------------------------------
+    Private Sub アクセント追加(ByVal lngIDX As Long, ByVal bolSET As Boolean)
+        Dim str単語 As String = objSEP(lngIDX)
+        Dim str発音 As String = objSEP.発音(lngIDX)
+        Dim str結果 As String = ""
+        Dim lng発音 As Long = 0
+        Dim lng単語 As Long = 1
+        If bolSET = False Then
+            For lng発音 = 1 To Len(str抑揚)
+                str単語 = Replace(str単語, Mid(str抑揚, lng発音, 1), "")
+            Next
+            objSEP(lngIDX) = str単語
+            Exit Sub
+        End If
+        For lng発音 = 1 To Len(str発音)
+            ' Marks that アクセント置換 put into the word stay where they stand.
+            Do While lng単語 <= Len(str単語) AndAlso InStr(str抑揚, Mid(str単語, lng単語, 1)) > 0
+                str結果 &= Mid(str単語, lng単語, 1)
+                lng単語 += 1
+            Loop
+            If Mid(str発音, lng発音, 1) = " " Then
+                str結果 &= Mid(str単語, lng単語, 1)
+                lng単語 += 1
+            Else
+                str結果 &= Mid(str発音, lng発音, 1)
+            End If
+        Next
+        objSEP(lngIDX) = str結果 & Mid(str単語, lng単語)
+    End Sub
+
+
+    '-------------------------------------------------------------------------------
+    ' 関数名  : アクセント置換    : acc.stk の規則で単語の抑揚を修正する
+    ' 機能    : 単語の種類(番号)、品詞(カンマ区切り)、原文の場所(enm一致)が合う規則を順に適用する
+    ' 返り値  :
+    '-------------------------------------------------------------------------------
+    Private Sub アクセント置換(ByVal lngIDX As Long)
+        Dim lng規則 As Integer = 0
+        Dim lng長 As Long = 0
+        Dim str単語 As String = objSEP(lngIDX)
+        Dim str原文 As String = ""
+        Dim str改文 As String = ""
+        For lng規則 = 0 To col番号.Count - 1
+            If col番号(lng規則) <> objSEP.種類(lngIDX) Then Continue For
+            If InStr("," & col品詞(lng規則) & ",", "," & CLng(objSEP.品詞(lngIDX)) & ",") = 0 Then Continue For
+            str原文 = col原文(lng規則)
+            str改文 = col改文(lng規則)
+            lng長 = Len(str原文)
+            Select Case True
+                Case col場所(lng規則) = enm一致.部分一致
+                    str単語 = アクセント部分置換(str単語, str原文, str改文, lng長)
+                Case col場所(lng規則) = enm一致.前方一致 And Left(str単語, lng長) = str原文
+                    str単語 = アクセント部分置換(Left(str単語, lng長), str原文, str改文, lng長) & Mid(str単語, lng長 + 1)
+                Case col場所(lng規則) = enm一致.後方一致 And Right(str単語, lng長) = str原文
+                    str単語 = Left(str単語, Len(str単語) - lng長) & アクセント部分置換(Right(str単語, lng長), str原文, str改文, lng長)
+                Case col場所(lng規則) = enm一致.完全一致 And str単語 = str原文
+                    str単語 = アクセント部分置換(str単語, str原文, str改文, lng長)
+            End Select
+        Next
+        objSEP(lngIDX) = str単語
     End Sub
 
 

@@ -471,7 +471,7 @@ Partial Public Class clsSTKMAIN
             End If
             bol前抑揚 = objINT.Change()
 
-            str1結合 = str1結合 & objSEP.単語取得(lng1単語)
+            str1結合 = str1結合 & objSEP.単語(lng1単語)
 
             '区切り判定
             Select Case True

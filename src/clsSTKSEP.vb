@@ -127,7 +127,7 @@ Public Class clsSTKSEP
         Tyo(1) = Tyo(2)
         For But = 1 To Len(strWRD)
             ''世代を送る
-            For Gen = enm世代.前 To enm世代.中
+            For Gen = enm世代.前 To enm世代.現
                 Cd(Gen) = Cd(Gen + 1)
                 Tyo(Gen) = Tyo(Gen + 1)
             Next Gen

@@ -652,7 +652,7 @@ Public Class clsSTKWAV
     End Function
 
     'MCI
-    <DllImport("winmm.dll", EntryPoint:="mciSendString", CharSet:=CharSet.Auto)> _
+    <DllImport("winmm.dll", EntryPoint:="mciSendString", CharSet:=CharSet.Unicode)> _
     Private Overloads Shared Function mciSendString(ByVal command As String, ByVal buffer As String, ByVal bufferSize As Integer, ByRef hwndCallback As IntPtr) As Integer
     End Function
 

@@ -34,7 +34,7 @@ Module mod標準
     Private Const strSJIS As String = "Shift_JIS"
 
     'メッセージウィンドウ
-    Public Sub メッセージ(ByVal strMSG As String, ByVal frmOWN As Form, Optional ByVal lngBTN As MessageBoxButtons = MessageBoxButtons.OK, Optional ByVal lngICO As MessageBoxIcon = MessageBoxIcon.Exclamation)
+    Public Sub メッセージ(ByVal strMSG As String, Optional ByVal frmOWN As Form = Nothing, Optional ByVal lngBTN As MessageBoxButtons = MessageBoxButtons.OK, Optional ByVal lngICO As MessageBoxIcon = MessageBoxIcon.Exclamation)
         'frmOWN = Nothing MODELESS 
         If frmOWN Is Nothing Then   'MODELESS
             ' Without an owner the box is not tied to any form.
