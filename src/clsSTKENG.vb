@@ -48,8 +48,8 @@ Public Class clsSTKENG
             For lngLEN = 3 To 2 Step -1
                 strCHR = Mid(strWRD, lngPOS, lngLEN)
                 If (Len(strWRD) > lngLEN) Then
-                    If (lngPOS = Len(strWRD) - lngLEN + 1) Then : strTMP = 読み取得(enm一致.部分一致2, strWRD) : End If
-                    If (bolMON And Len(strCHR) = lngLEN And strTMP = "") Then : strTMP = 読み取得(enm一致.部分一致1, strWRD) : End If
+                    If (lngPOS = Len(strWRD) - lngLEN + 1) Then : strTMP = 読み取得(enm一致.部分一致2, strCHR) : End If
+                    If (bolMON And Len(strCHR) = lngLEN And strTMP = "") Then : strTMP = 読み取得(enm一致.部分一致1, strCHR) : End If
                 End If
                 If (strTMP <> "") Then
                     bolOKK = True
@@ -63,7 +63,7 @@ Public Class clsSTKENG
             ' lngLEN is 1 only when neither length matched, so the loop ran to the end.
             If (lngLEN = 1) Then
                 strCHR = Mid(strWRD, lngPOS, 1)
-                strTMP = 読み取得(enm一致.部分一致3, strWRD)
+                strTMP = 読み取得(enm一致.部分一致3, strCHR)
                 strRLT = strRLT & strTMP
             End If
         Next lngPOS

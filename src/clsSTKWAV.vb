@@ -333,18 +333,18 @@ Public Class clsSTKWAV
 
     ''DLL参照**********************************************************************************
     'WAV合成
-    Private Declare Function Synthe_F1 Lib "f1\AquesTalk.dll" Alias "AquesTalk_Synthe" (ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
+    Private Declare Function Synthe_F1 Lib "f1\AquesTalk.dll" Alias "AquesTalk_Synthe" (<MarshalAs(UnmanagedType.LPStr)> ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
     ''' <summary>
     ''' Each voice has its own AquesTalk.dll in a subfolder; Dir移動 sets the current directory first
     ''' so these relative paths resolve under the dll folder.
     ''' </summary>
-    Private Declare Function Synthe_F2 Lib "f2\AquesTalk.dll" Alias "AquesTalk_Synthe" (ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
-    Private Declare Function Synthe_M1 Lib "m1\AquesTalk.dll" Alias "AquesTalk_Synthe" (ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
-    Private Declare Function Synthe_M2 Lib "m2\AquesTalk.dll" Alias "AquesTalk_Synthe" (ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
-    Private Declare Function Synthe_R1 Lib "r1\AquesTalk.dll" Alias "AquesTalk_Synthe" (ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
-    Private Declare Function Synthe_IMD1 Lib "imd1\AquesTalk.dll" Alias "AquesTalk_Synthe" (ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
-    Private Declare Function Synthe_DVD Lib "dvd\AquesTalk.dll" Alias "AquesTalk_Synthe" (ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
-    Private Declare Function Synthe_JGR Lib "jgr\AquesTalk.dll" Alias "AquesTalk_Synthe" (ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
+    Private Declare Function Synthe_F2 Lib "f2\AquesTalk.dll" Alias "AquesTalk_Synthe" (<MarshalAs(UnmanagedType.LPStr)> ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
+    Private Declare Function Synthe_M1 Lib "m1\AquesTalk.dll" Alias "AquesTalk_Synthe" (<MarshalAs(UnmanagedType.LPStr)> ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
+    Private Declare Function Synthe_M2 Lib "m2\AquesTalk.dll" Alias "AquesTalk_Synthe" (<MarshalAs(UnmanagedType.LPStr)> ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
+    Private Declare Function Synthe_R1 Lib "r1\AquesTalk.dll" Alias "AquesTalk_Synthe" (<MarshalAs(UnmanagedType.LPStr)> ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
+    Private Declare Function Synthe_IMD1 Lib "imd1\AquesTalk.dll" Alias "AquesTalk_Synthe" (<MarshalAs(UnmanagedType.LPStr)> ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
+    Private Declare Function Synthe_DVD Lib "dvd\AquesTalk.dll" Alias "AquesTalk_Synthe" (<MarshalAs(UnmanagedType.LPStr)> ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
+    Private Declare Function Synthe_JGR Lib "jgr\AquesTalk.dll" Alias "AquesTalk_Synthe" (<MarshalAs(UnmanagedType.LPStr)> ByVal koe As String, ByVal iSpeed As Short, ByRef size As Integer) As IntPtr
 
     'WAVファイル破棄
     Private Declare Sub FreeWave_F1 Lib "f1\AquesTalk.dll" Alias "AquesTalk_FreeWave" (ByVal ptrADR As IntPtr)
