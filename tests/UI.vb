@@ -1,0 +1,71 @@
+Imports System.Collections.Concurrent
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs test code on one thread, as the program runs its forms on one thread: the default form
+''' instances (My.Forms) belong to the thread that makes them.
+''' </summary>
+Friend Module UI
+    Private ReadOnly colACT As New BlockingCollection(Of Action)
+    Private objTHR As Thread
+
+    Friend Sub Run(ByVal act As Action)
+        If objTHR Is Nothing Then
+            objTHR = New Thread(Sub()
+                                    Do
+                                        Dim objACT As Action = Nothing
+                                        If colACT.TryTake(objACT, 20) Then objACT() Else Application.DoEvents()
+                                    Loop
+                                End Sub)
+            objTHR.IsBackground = True
+            objTHR.Start()
+        End If
+        Dim excERR As Exception = Nothing
+        Dim objEND As New ManualResetEventSlim
+        colACT.Add(Sub()
+                       Try
+                           act()
+                       Catch ex As Exception
+                           excERR = ex
+                       End Try
+                       objEND.Set()
+                   End Sub)
+        objEND.Wait()
+        If excERR IsNot Nothing Then Throw New Exception(excERR.Message, excERR)
+    End Sub
+
+    ''' <summary>
+    ''' Pumps messages until the condition holds, for at most the given seconds.
+    ''' </summary>
+    Friend Function WaitFor(ByVal fnc As Func(Of Boolean), Optional ByVal intSEC As Integer = 30) As Boolean
+        Dim datEND As DateTime = DateTime.Now.AddSeconds(intSEC)
+        Do Until fnc()
+            If DateTime.Now > datEND Then Return False
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Calls a private member of the program's own code.
+    ''' </summary>
+    Friend Function CallPrivate(ByVal obj As Object, ByVal strNAM As String, ParamArray args() As Object) As Object
+        Return obj.GetType().GetMethod(strNAM, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(obj, args)
+    End Function
+
+    Friend ReadOnly Property MainForm As frmメイン
+        Get
+            Return SofTalk.My.MyProject.Forms.frmメイン
+        End Get
+    End Property
+
+    Friend ReadOnly Property Settings As frm設定
+        Get
+            Return SofTalk.My.MyProject.Forms.frm設定
+        End Get
+    End Property
+End Module
