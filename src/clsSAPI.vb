@@ -69,6 +69,8 @@ Public Class clsSAPI
             ' fully written.
             objVIC.WaitUntilDone(-1)
             objREC.Close()
+            ' The voice speaks to the sound device again, not to the closed file.
+            objVIC.AudioOutputStream = Nothing
 
         End If
 
