@@ -475,7 +475,9 @@ Public Class frmメイン
 
     '   コマンドチェック
     Private Sub timCMD_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timCMD.Tick
-        objCMD.CHECK()
+        ' Run outside the Tick: Mono fires no Tick while one runs, and a reading started by a
+        ' command runs inside CHECK, where later commands must still act.
+        BeginInvoke(New MethodInvoker(AddressOf objCMD.CHECK))
     End Sub
 
     Dim bolCALL As Boolean = False

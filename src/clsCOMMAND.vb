@@ -19,9 +19,10 @@ Public Class clsCOMMAND
     Dim str取出 As String = ""
     Dim strCHAR() As String = {}
     Dim str処理 As String = ""
+    Dim str読込 As String = ""
 
     ' Everything after "/w:" is the text to read, ending in CRLF. Before it, "/" splits a file
-    ' path from options: "a.txt/s:120/w:hi" sets speed 120, loads a.txt and returns "hi".
+    ' path from options: "a.txt/s:120/w:hi" sets speed 120 and returns a.txt's text, then "hi".
     intIND = InStr(str引数, "/w:", CompareMethod.Text)
 
     If (intIND = 0I) Then
@@ -57,8 +58,8 @@ Public Class clsCOMMAND
     Next
 
     ' Split always returns at least one element, so strCHAR(0) exists even for empty input.
-    If Trim(strCHAR(0I)) <> "" Then
-      テキスト読込(strCHAR(0I), str設定内容, "Shift_JIS")
+    If Trim(strCHAR(0I)) <> "" AndAlso テキスト読込(strCHAR(0I), str読込, "Shift_JIS") Then
+      str設定内容 = str読込 & str設定内容
     End If
 
     Return str設定内容

@@ -70,11 +70,10 @@ unsigned char *AquesTalk_Synthe(const char *koe, short speed, int *size)
     char text[8192];
     fprintf(stderr, "[%s] %s\n", VOICE, koe);
     if (!espeak_text(koe, text, sizeof text)) { *size = 105; return NULL; }
-    if (!source_rate) {
-        source_rate = espeak_Initialize(AUDIO_OUTPUT_SYNCHRONOUS, 0, NULL, 0);
-        if (source_rate <= 0 || espeak_SetVoiceByName(VOICE) != EE_OK) { source_rate = 0; *size = 100; return NULL; }
-        espeak_SetSynthCallback(collect);
-    }
+    if (!source_rate) source_rate = espeak_Initialize(AUDIO_OUTPUT_SYNCHRONOUS, 0, NULL, 0);
+    /* The voice libraries share one espeak-ng: each call sets its own voice and callback. */
+    if (source_rate <= 0 || espeak_SetVoiceByName(VOICE) != EE_OK) { source_rate = 0; *size = 100; return NULL; }
+    espeak_SetSynthCallback(collect);
     int wpm = 175 * speed / 100;
     espeak_SetParameter(espeakRATE, wpm < 80 ? 80 : wpm > 450 ? 450 : wpm, 0);
     count = 0;
