@@ -125,9 +125,12 @@ Public Class frm設定
     End Sub
 
     Private Sub btn変更_Click(sender As Object, e As EventArgs) Handles btn変更.Click
-        If 入力確認(lst単語.SelectedIndex, False) = False Then Exit Sub
-        読み追加(lst単語.SelectedIndex)
-        読み削除(lst単語.SelectedIndex)
+        Dim intIDX As Integer = lst単語.SelectedIndex
+        If 入力確認(intIDX, False) = False Then Exit Sub
+        ' The old entry is removed by its index: Mono's ListBox does not move the selection down
+        ' when an entry is inserted before it.
+        読み追加(intIDX)
+        読み削除(intIDX + 1)
     End Sub
 
     Private Sub btn削除_Click(sender As Object, e As EventArgs) Handles btn削除.Click

@@ -57,6 +57,40 @@ Friend Module UI
         Return obj.GetType().GetMethod(strNAM, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(obj, args)
     End Function
 
+    Private Function Field(ByVal obj As Object, ByVal strNAM As String) As Object
+        Dim typ As Type = obj.GetType()
+        Do While typ.GetField(strNAM, BindingFlags.NonPublic Or BindingFlags.Instance) Is Nothing
+            typ = typ.BaseType
+        Loop
+        Return typ.GetField(strNAM, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj)
+    End Function
+
+    ''' <summary>
+    ''' Answers the dialogs that open while act runs, as a user would: a message box is closed and
+    ''' its text kept, a file dialog gets strFILE and is confirmed. Returns the messages.
+    ''' </summary>
+    Friend Function Dialogs(ByVal act As Action, Optional ByVal strFILE As String = "") As List(Of String)
+        Dim colMSG As New List(Of String)
+        Dim tim As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tim.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                     Select Case frm.GetType().Name
+                                         Case "MessageBoxForm"
+                                             colMSG.Add(Field(frm, "msgbox_text"))
+                                             frm.Close()
+                                         Case "DialogForm"
+                                             Dim dlg As Object = Field(frm, "owner")
+                                             CType(Field(dlg, "fileNameComboBox"), ComboBox).Text = strFILE
+                                             CType(Field(dlg, "openSaveButton"), Button).PerformClick()
+                                     End Select
+                                 Next
+                             End Sub
+        tim.Start()
+        act()
+        tim.Stop()
+        Return colMSG
+    End Function
+
     Friend ReadOnly Property MainForm As frmメイン
         Get
             Return SofTalk.My.MyProject.Forms.frmメイン
