@@ -50,6 +50,21 @@ Public Class SpeakingTests
     End Sub
 
     <Fact>
+    Public Sub TheRecordButtonAsksForTheFileThatTheReadingIsSavedTo()
+        UI.Run(Sub()
+                   Dim strWAV As String = Path.Combine(Path.GetTempPath(), "録音.wav")
+                   File.Delete(strWAV)
+                   UI.MainForm.Show()
+                   UI.Dialogs(Sub() UI.MainForm.chk録音.Checked = True, strWAV)
+                   Assert.True(UI.MainForm.chk録音.Checked)
+                   Read("あいう")
+                   Assert.False(UI.MainForm.chk録音.Checked)
+                   Assert.True(New FileInfo(strWAV).Length > 44 + 6400)
+                   File.Delete(strWAV)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ButtonsStopSkipAndGoBackWhilePlaying()
         UI.Run(Sub()
                    Dim frm As frmメイン = UI.MainForm
