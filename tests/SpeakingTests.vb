@@ -65,11 +65,14 @@ Public Class SpeakingTests
     End Sub
 
     <Fact>
-    Public Sub ButtonsStopSkipAndGoBackWhilePlaying()
+    Public Sub ButtonsStopSkipGoBackAndClear()
         UI.Run(Sub()
                    Dim frm As frmメイン = UI.MainForm
                    Assert.Equal({"いち。", "SofTalk"}, Read("いち" & vbCrLf & "に" & vbCrLf & "さん", Sub(i) If i = 1 Then frm.chk中止.Checked = True))
                    Assert.Equal({"いち。", "に。", "さん。", "SofTalk"}, Read("いち" & vbCrLf & "に" & vbCrLf & "さん", Sub(i) If i = 1 Then frm.chk次行.Checked = True))
+                   frm.chk消去.Checked = True
+                   Assert.Equal("", frm.txt内容.Text)
+                   Assert.False(frm.chk消去.Checked)
                    Dim bolBACK As Boolean = False
                    Assert.Equal({"いち。", "に。", "いち。", "に。", "SofTalk"}, Read("いち" & vbCrLf & "に", Sub(i)
                                                                                                                If frm.Text = "に。" And Not bolBACK Then bolBACK = True : frm.chk前行.Checked = True
