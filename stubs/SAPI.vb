@@ -97,9 +97,12 @@ End Class
 ''' need the MBROLA program, which is not on this system.
 ''' </summary>
 Public Class SpObjectTokens
-    Private colVIC As New ArrayList
+    Private Shared colVIC As ArrayList
 
     Public Sub New()
+        ' Read once: clsSAPI asks for the voices before every phrase.
+        If colVIC IsNot Nothing Then Exit Sub
+        colVIC = New ArrayList
         Dim objPRC As New Process
         objPRC.StartInfo = New ProcessStartInfo("espeak-ng", "--voices=ja")
         objPRC.StartInfo.UseShellExecute = False
