@@ -42,15 +42,10 @@ Public Class SapiTests
     <Fact>
     Public Sub StopEndsTheSapiReading()
         UI.Run(Sub()
-                   Dim frm As frmメイン = UI.MainForm
-                   frm.Show()
+                   UI.MainForm.Show()
                    UI.Settings.VOICE = clsSTKWAV.enmVIC.SAPI
                    Dim datSTART As DateTime = DateTime.Now
-                   Dim hdlWAIT As clsSTKMAIN.WaitEventHandler = Sub() frm.chk中止.Checked = True
-                   AddHandler frm.STKMAIN.Wait, hdlWAIT
-                   frm.txt内容.Text = "あいうえおかきくけこさしすせそ" & vbCrLf & "たちつてと"
-                   frm.chk再生.Checked = True
-                   RemoveHandler frm.STKMAIN.Wait, hdlWAIT
+                   UI.Read("あいうえおかきくけこさしすせそ" & vbCrLf & "たちつてと", Sub(i) UI.MainForm.chk中止.Checked = True)
                    UI.Settings.VOICE = clsSTKWAV.enmVIC.女性1
                    Assert.True((DateTime.Now - datSTART).TotalSeconds < 1)
                End Sub)

@@ -6,31 +6,6 @@ Imports System.IO
 ''' </summary>
 Public Class SpeakingTests
 
-    ''' <summary>
-    ''' Shows the main window with the given text and the phrase shown in the title (chkTTL), and
-    ''' returns the titles the reading sets, calling act on each wait of the reading.
-    ''' </summary>
-    Private Shared Function Read(ByVal strTXT As String, Optional ByVal act As Action(Of Integer) = Nothing) As List(Of String)
-        Dim col題名 As New List(Of String)
-        Dim intWAIT As Integer = 0
-        Dim frm As frmメイン = UI.MainForm
-        frm.Show()
-        UI.Settings.chkTTL.Checked = True
-        Dim hdlTXT As EventHandler = Sub() col題名.Add(frm.Text)
-        Dim hdlWAIT As clsSTKMAIN.WaitEventHandler = Sub()
-                                                        intWAIT += 1
-                                                        If act IsNot Nothing Then act(intWAIT)
-                                                    End Sub
-        AddHandler frm.TextChanged, hdlTXT
-        AddHandler frm.STKMAIN.Wait, hdlWAIT
-        frm.txt内容.Text = strTXT
-        frm.chk再生.Checked = True
-        RemoveHandler frm.TextChanged, hdlTXT
-        RemoveHandler frm.STKMAIN.Wait, hdlWAIT
-        UI.Settings.chkTTL.Checked = False
-        Return col題名
-    End Function
-
     <Fact>
     Public Sub PlayReadsEveryLineAndRecordsEveryPhrase()
         UI.Run(Sub()
@@ -38,7 +13,7 @@ Public Class SpeakingTests
                    UI.MainForm.Show()
                    UI.MainForm.STKMAIN.RECORD = True
                    UI.MainForm.STKMAIN.PATH = strWAV
-                   Assert.Equal({"あいう。", "かきく。", "SofTalk"}, Read("あいう" & vbCrLf & "かきく"))
+                   Assert.Equal({"あいう。", "かきく。", "SofTalk"}, UI.Read("あいう" & vbCrLf & "かきく"))
                    Dim bytWAV() As Byte = File.ReadAllBytes(strWAV)
                    Assert.Equal(bytWAV.Length - 8, BitConverter.ToInt32(bytWAV, 4))
                    Assert.Equal(bytWAV.Length - 44, BitConverter.ToInt32(bytWAV, 40))
@@ -57,7 +32,7 @@ Public Class SpeakingTests
                    UI.MainForm.Show()
                    UI.Dialogs(Sub() UI.MainForm.chk録音.Checked = True, strWAV)
                    Assert.True(UI.MainForm.chk録音.Checked)
-                   Read("あいう")
+                   UI.Read("あいう")
                    Assert.False(UI.MainForm.chk録音.Checked)
                    Assert.True(New FileInfo(strWAV).Length > 44 + 6400)
                    File.Delete(strWAV)
@@ -68,13 +43,13 @@ Public Class SpeakingTests
     Public Sub ButtonsStopSkipGoBackAndClear()
         UI.Run(Sub()
                    Dim frm As frmメイン = UI.MainForm
-                   Assert.Equal({"いち。", "SofTalk"}, Read("いち" & vbCrLf & "に" & vbCrLf & "さん", Sub(i) If i = 1 Then frm.chk中止.Checked = True))
-                   Assert.Equal({"いち。", "に。", "さん。", "SofTalk"}, Read("いち" & vbCrLf & "に" & vbCrLf & "さん", Sub(i) If i = 1 Then frm.chk次行.Checked = True))
+                   Assert.Equal({"いち。", "SofTalk"}, UI.Read("いち" & vbCrLf & "に" & vbCrLf & "さん", Sub(i) If i = 1 Then frm.chk中止.Checked = True))
+                   Assert.Equal({"いち。", "に。", "さん。", "SofTalk"}, UI.Read("いち" & vbCrLf & "に" & vbCrLf & "さん", Sub(i) If i = 1 Then frm.chk次行.Checked = True))
                    frm.chk消去.Checked = True
                    Assert.Equal("", frm.txt内容.Text)
                    Assert.False(frm.chk消去.Checked)
                    Dim bolBACK As Boolean = False
-                   Assert.Equal({"いち。", "に。", "いち。", "に。", "SofTalk"}, Read("いち" & vbCrLf & "に", Sub(i)
+                   Assert.Equal({"いち。", "に。", "いち。", "に。", "SofTalk"}, UI.Read("いち" & vbCrLf & "に", Sub(i)
                                                                                                                If frm.Text = "に。" And Not bolBACK Then bolBACK = True : frm.chk前行.Checked = True
                                                                                                            End Sub))
                End Sub)
@@ -85,10 +60,10 @@ Public Class SpeakingTests
         UI.Run(Sub()
                    Dim frm As frmメイン = UI.MainForm
                    Dim datSTART As DateTime = DateTime.Now
-                   Read("あ")
+                   UI.Read("あ")
                    Dim dblPLAIN As Double = (DateTime.Now - datSTART).TotalSeconds
                    datSTART = DateTime.Now
-                   Read("あ", Sub(i)
+                   UI.Read("あ", Sub(i)
                                  If i = 1 Then frm.chk停止.Checked = True
                                  If i = 40 Then frm.chk停止.Checked = False
                              End Sub)
@@ -115,7 +90,7 @@ Public Class SpeakingTests
     Public Sub KanjiWithoutConversionIsRefusedWithTheErrorInTheTitle()
         UI.Run(Sub()
                    UI.Settings.rdo変換2.Checked = True
-                   Read("今日")
+                   UI.Read("今日")
                    UI.Settings.rdo変換0.Checked = True
                    Assert.Equal("SofTalk - 読み上げエラー「301:文中に漢字等が含まれている／文字列の冗長」", UI.MainForm.Text)
                End Sub)

@@ -91,6 +91,31 @@ Friend Module UI
         Return colMSG
     End Function
 
+    ''' <summary>
+    ''' Shows the main window with the given text and the phrase shown in the title (chkTTL), and
+    ''' returns the titles the reading sets, calling act on each wait of the reading.
+    ''' </summary>
+    Friend Function Read(ByVal strTXT As String, Optional ByVal act As Action(Of Integer) = Nothing) As List(Of String)
+        Dim col題名 As New List(Of String)
+        Dim intWAIT As Integer = 0
+        Dim frm As frmメイン = UI.MainForm
+        frm.Show()
+        UI.Settings.chkTTL.Checked = True
+        Dim hdlTXT As EventHandler = Sub() col題名.Add(frm.Text)
+        Dim hdlWAIT As clsSTKMAIN.WaitEventHandler = Sub()
+                                                        intWAIT += 1
+                                                        If act IsNot Nothing Then act(intWAIT)
+                                                    End Sub
+        AddHandler frm.TextChanged, hdlTXT
+        AddHandler frm.STKMAIN.Wait, hdlWAIT
+        frm.txt内容.Text = strTXT
+        frm.chk再生.Checked = True
+        RemoveHandler frm.TextChanged, hdlTXT
+        RemoveHandler frm.STKMAIN.Wait, hdlWAIT
+        UI.Settings.chkTTL.Checked = False
+        Return col題名
+    End Function
+
     Friend ReadOnly Property MainForm As frmメイン
         Get
             Return SofTalk.My.MyProject.Forms.frmメイン
