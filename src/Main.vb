@@ -354,13 +354,13 @@ Public Class frmメイン
         col全半 = New ArrayList
         For lngLOOP = 0 To frm設定.WORD.Items.Count - 1
             ' Two tabs are appended so Split always yields at least three fields, even for an
-            ' entry with no tabs. For example, "よみ" gives "よみ","","","", and Val("") is 0.
+            ' entry with no tabs. For example, "よみ" gives "よみ","","","", and CBoolX("") is False.
             strGET = frm設定.WORD.Items(lngLOOP) & New String(vbTab, 2)
             strTMP = Split(strGET, vbTab)
             col読み.Add(strTMP(0))
             col単語.Add(strTMP(1))
             ' Entry layout is reading, word, compare flag.
-            col全半.Add(Val(strTMP(2)))
+            col全半.Add(CBoolX(strTMP(2)))
         Next
     End Sub
 
@@ -378,7 +378,7 @@ Public Class frmメイン
             strTXT = 連続文字圧縮(strTXT, "ｗ", "わらわら")
         End If
         For lngLOOP = 0 To col単語.Count - 1
-            ' Flag 0 compares as text. Any other value needs an exact binary match.
+            ' A False flag (0) compares as text. True (全/半角を区別) needs an exact binary match.
             If col全半(lngLOOP) = 0 Then
                 lngTYPE = CompareMethod.Text
             Else

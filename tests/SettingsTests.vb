@@ -82,18 +82,20 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub TheReadingUsesTheEntriesAndReadsRunsOfW()
+    Public Sub TheReadingUsesTheEntriesWithTheirWidthFlagAndReadsRunsOfW()
         UI.Run(Sub()
                    Dim frmM As frmメイン = UI.MainForm
                    frmM.Show()
                    UI.Settings.lst単語.Items.Add("きょう" & vbTab & "今日" & vbTab & "False")
+                   UI.Settings.lst単語.Items.Add("ぴーしー" & vbTab & "PC" & vbTab & "False")
+                   UI.Settings.lst単語.Items.Add("えむ" & vbTab & "M" & vbTab & "True")
                    UI.Settings.chkWW.Checked = True
-                   Dim args() As Object = {"今日はwww"}
+                   Dim args() As Object = {"今日はwwwPCとＰＣとMとＭ"}
                    UI.CallPrivate(frmM, "置換設定")
                    UI.CallPrivate(frmM, "置換実行", args)
                    UI.Settings.lst単語.Items.Clear()
                    UI.Settings.chkWW.Checked = False
-                   Assert.Equal("きょうはわらわら", args(0))
+                   Assert.Equal("きょうはわらわらぴーしーとぴーしーとえむとＭ", args(0))
                End Sub)
     End Sub
 
