@@ -107,9 +107,7 @@ Public Class CommandTests
                    Dim col状態 As New List(Of String)
                    frm.Show()
                    Dim fnc As Action(Of Integer) = Sub(intID)
-                                                       Dim m As Message = Message.Create(frm.Handle, &H312, New IntPtr(intID), IntPtr.Zero)
-                                                       Dim args() As Object = {m}
-                                                       frm.GetType().GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, args)
+                                                       UI.CallPrivate(frm, "WndProc", Message.Create(frm.Handle, &H312, New IntPtr(intID), IntPtr.Zero))
                                                    End Sub
                    Dim intWAIT As Integer = 0
                    Dim hdlWAIT As clsSTKMAIN.WaitEventHandler = Sub()

@@ -6,7 +6,7 @@ Public Class ConversionTests
 
     Private Shared Function 変換(ByVal strTXT As String, Optional ByVal bol抑揚 As Boolean = True) As String
         ' Speech sets the accent step on or off before each phrase, as rdo変換0 or rdo変換1 asks.
-        Dim objINT As clsSTKINT = GetType(clsSTKMAIN).GetField("objINT", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(objMAIN)
+        Dim objINT As clsSTKINT = UI.Field(objMAIN, "objINT")
         objINT.Intonation = bol抑揚
         Return UI.CallPrivate(objMAIN, "変換", strTXT)
     End Function

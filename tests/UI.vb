@@ -57,7 +57,10 @@ Friend Module UI
         Return obj.GetType().GetMethod(strNAM, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(obj, args)
     End Function
 
-    Private Function Field(ByVal obj As Object, ByVal strNAM As String) As Object
+    ''' <summary>
+    ''' Reads a private field of the program's own code.
+    ''' </summary>
+    Friend Function Field(ByVal obj As Object, ByVal strNAM As String) As Object
         Dim typ As Type = obj.GetType()
         Do While typ.GetField(strNAM, BindingFlags.NonPublic Or BindingFlags.Instance) Is Nothing
             typ = typ.BaseType
