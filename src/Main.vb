@@ -291,6 +291,7 @@ Public Class frmメイン
             ' DoEvents lets button clicks, hotkeys and the timer run between lines. That is how
             ' the checkboxes tested below change, and how the form can close mid-loop.
             Application.DoEvents()
+            If bol終了 Then Exit Sub
             '   文字置換
             置換実行(strTXT文章(lngLOOP))
             '   プロパティ設定

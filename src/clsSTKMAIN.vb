@@ -111,6 +111,8 @@ Partial Public Class clsSTKMAIN
         Next
 
         For lng1文字 = 0 To col文節.Count - 1
+            ' Checked before each phrase, so CANCEL ends the line before the next phrase starts.
+            If bol発声 = False Then Exit For
             If objFRM IsNot Nothing Then
                 objFRM.Text = col文節(lng1文字)
             End If
@@ -284,7 +286,7 @@ Partial Public Class clsSTKMAIN
         Dim lng1ブロック As Long
         ' Cuts the text into chunks of up to 100 characters and adds the delimiter to each. Empty
         ' text still gives one chunk that holds only the delimiter.
-        For lng1ブロック = 1 To Len(str文節) / 100 + 1
+        For lng1ブロック = 1 To (Len(str文節) - 1) \ 100 + 1
             col分割.Add(Mid(str文節, (lng1ブロック - 1) * 100 + 1, 100) & str区切)
         Next
     End Sub

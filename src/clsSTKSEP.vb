@@ -135,8 +135,8 @@ Public Class clsSTKSEP
             Cd(2) = Mid(strWRD, But + 1, 1)
             Tyo(2) = 種類判定(Cd(2))
             ' After kanji an iteration mark becomes 々. After kana it repeats the previous
-            ' character, voiced for ヾ and ゞ. The substitute moves into Cd(0), so a chain of marks
-            ' keeps repeating it.
+            ' character, voiced for ヾ and ゞ. The substitute takes the previous character's class,
+            ' so it stays in that word, and moves into Cd(0), so a chain of marks keeps repeating it.
             If (Tyo(0) = enm種類.漢字 Or Tyo(0) = enm種類.平仮名 Or Tyo(0) = enm種類.片仮名) And InStr("ヽヾゝゞ〃", Cd(1)) > 0 Then
                 Select Case True
                     Case (Tyo(0) = enm種類.漢字)
@@ -146,6 +146,7 @@ Public Class clsSTKSEP
                     Case Else
                         Cd(1) = Cd(0)
                 End Select
+                Tyo(1) = Tyo(0)
             Else
                 ''種類結合
                 種類結合(Tyo, Cd)

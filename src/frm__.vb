@@ -141,8 +141,8 @@ Public Class frm設定
     End Sub
 
     Private Sub txt単語_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles txt単語.KeyDown
-        Select Case e.KeyValue
-            Case 1    'Ctrl+Aを無効にする
+        Select Case e.KeyData
+            Case Keys.Control Or Keys.A    'Ctrl+Aを無効にする
                 e.Handled = True
         End Select
     End Sub

@@ -396,18 +396,18 @@ Module mod標準
 
     Public Function バイナリ読込(ByVal strNAM As String, ByRef bytBUF As Byte()) As Boolean
         Try
-            Dim fs As New IO.FileStream(strNAM, IO.FileMode.Open, IO.FileAccess.Read)
-            ' An empty file gives -1, so the array is empty and the loop is skipped.
-            Dim lngMAX As Long = fs.Length - 1
+            Using fs As New IO.FileStream(strNAM, IO.FileMode.Open, IO.FileAccess.Read)
+                ' An empty file gives -1, so the array is empty and the loop is skipped.
+                Dim lngMAX As Long = fs.Length - 1
 
-            ReDim bytBUF(lngMAX)
-            Dim lngPOS As Long
+                ReDim bytBUF(lngMAX)
+                Dim lngPOS As Long
 
-            For lngPOS = 0 To lngMAX
-                bytBUF(lngPOS) = fs.ReadByte()
-            Next lngPOS
+                For lngPOS = 0 To lngMAX
+                    bytBUF(lngPOS) = fs.ReadByte()
+                Next lngPOS
 
-            fs.Close()
+            End Using
         Catch ex As Exception
             Return False
         End Try
@@ -427,13 +427,13 @@ Module mod標準
         End If
 
         Try
-            Dim fs As New IO.FileStream(strNAM, flgMODE, IO.FileAccess.Write)
-            If lngPOS > 0 Then
-                fs.Position = lngPOS
-            End If
-            fs.Write(bytBUF, 0, bytBUF.Length)
+            Using fs As New IO.FileStream(strNAM, flgMODE, IO.FileAccess.Write)
+                If lngPOS > 0 Then
+                    fs.Position = lngPOS
+                End If
+                fs.Write(bytBUF, 0, bytBUF.Length)
 
-            fs.Close()
+            End Using
         Catch ex As Exception
             Return False
         End Try
@@ -447,10 +447,9 @@ Module mod標準
         If パス確認(strNAM, vbNormal) = False Then Return False
 
         Try
-            With New IO.StreamReader(strNAM, System.Text.Encoding.GetEncoding(strENC))
-                strBUF = .ReadToEnd()
-                .Close()
-            End With
+            Using objSTR As New IO.StreamReader(strNAM, System.Text.Encoding.GetEncoding(strENC))
+                strBUF = objSTR.ReadToEnd()
+            End Using
         Catch ex As Exception
             Return False
         End Try
@@ -461,10 +460,9 @@ Module mod標準
 
     Public Function テキスト書込(ByVal strNAM As String, ByVal strBUF As String, Optional ByVal strENC As String = "Shift_JIS") As Boolean
         Try
-            With New System.IO.StreamWriter(strNAM, False, System.Text.Encoding.GetEncoding(strENC))
-                .Write(strBUF)
-                .Close()
-            End With
+            Using objSTR As New System.IO.StreamWriter(strNAM, False, System.Text.Encoding.GetEncoding(strENC))
+                objSTR.Write(strBUF)
+            End Using
         Catch ex As Exception
             Return False
         End Try

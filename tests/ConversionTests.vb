@@ -44,6 +44,7 @@ Public Class ConversionTests
     <Theory>
     <InlineData("これは", "これわ")>
     <InlineData("ｶﾞｷﾞ", "ガギ")>
+    <InlineData("あゝゝ", "あああ")>
     <InlineData("A&B", "エー/アンド/ビー")>
     Public Sub KanaAndSymbols(ByVal strTXT As String, ByVal strEXP As String)
         Assert.Equal(strEXP, 変換(strTXT))

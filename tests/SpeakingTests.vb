@@ -44,7 +44,8 @@ Public Class SpeakingTests
         UI.Run(Sub()
                    Dim frm As frmメイン = UI.MainForm
                    Assert.Equal({"いち。", "SofTalk"}, UI.Read("いち" & vbCrLf & "に" & vbCrLf & "さん", Sub(i) If i = 1 Then frm.chk中止.Checked = True))
-                   Assert.Equal({"いち。", "に。", "さん。", "SofTalk"}, UI.Read("いち" & vbCrLf & "に" & vbCrLf & "さん", Sub(i) If i = 1 Then frm.chk次行.Checked = True))
+                   ' 次行 skips the rest of the line, its second phrase too.
+                   Assert.Equal({"いち。", "に。", "さん。", "SofTalk"}, UI.Read("いち。よん" & vbCrLf & "に" & vbCrLf & "さん", Sub(i) If i = 1 Then frm.chk次行.Checked = True))
                    frm.chk消去.Checked = True
                    Assert.Equal("", frm.txt内容.Text)
                    Assert.False(frm.chk消去.Checked)

@@ -26,7 +26,11 @@ Public Class StartTests
                    Assert.Equal(500, frm.Width)
                    Assert.Equal(30, frm.trk音量.Value)
                    Assert.Equal(150, frm.trk速度.Value)
-                   frm.Close()
+                   ' Closed while reading, as the 再生 loop lets messages run between lines.
+                   frm.txt内容.Text = "あいう" & vbCrLf & "かきく"
+                   frm.BeginInvoke(New MethodInvoker(AddressOf frm.Close))
+                   frm.chk再生.Checked = True
+                   Assert.True(frm.IsDisposed)
                End Sub)
     End Sub
 
