@@ -196,6 +196,12 @@ Public Class frmメイン
         If bolEND Then
             Me.Close()
         End If
+        ' Closed during the reading: the quit that the close posted went to the pump of the reading
+        ' or to the closed window under Mono, and the program would run on unseen. Quit again.
+        If bol終了 Then
+            My.Application.ApplicationContext.MainForm = Nothing
+            My.Application.ApplicationContext.ExitThread()
+        End If
     End Sub
 
     '   一時停止

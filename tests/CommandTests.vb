@@ -155,7 +155,8 @@ Public Class CommandTests
     Public Sub ASecondLaunchHandsItsCommandToTheRunningProgram()
         Dim strINI As String = Path.Combine(strパス, "SofTalk.ini")
         File.WriteAllText(strINI, "SofTalk" & vbTab & "4" & vbCrLf & "chkFILE" & vbTab & "True" & vbCrLf)
-        Dim objPRC As Process = Start("", "")
+        ' Closed at once while it reads, the first one ends too.
+        Dim objPRC As Process = Start("/w:" & New String("あ"c, 80), "")
         Threading.Thread.Sleep(3000)
         Assert.False(objPRC.HasExited)
         Dim objSEC As Process = Start("/close_now", "")
