@@ -94,78 +94,77 @@ Public Class clsSTKSEP
     Public Sub 単語分割(ByVal strWRD As String)
         ' Readings from mrk.stk are applied to the whole text before splitting. Currency signs are
         ' handled only after splitting, because a sign must see whether a number follows it.
-        Dim Wrd As String = ""
         Me.col単語 = New ArrayList
         Me.col種類 = New ArrayList
         Me.col品詞 = New ArrayList
         Me.col発音 = New ArrayList
         '' 設定クリア
-        Wrd = strWRD
         ''特殊単語の変換(入力処理時なので合成をしない)
-        Wrd = 文字置換(Wrd)
+        strWRD = 文字置換(strWRD)
         ''文字の種類毎に分割
-        種類分け(Wrd)
+        種類分け(strWRD)
         特殊置換()
     End Sub
 
     ''文字の種類毎に分割
     Public Sub 種類分け(ByVal strWRD As String)
-        Dim But As Long
-        Dim Gen As enm世代 = enm世代.前
-        Dim Tyo() As enm種類 = {enm種類.記号, enm種類.記号, enm種類.記号}
-        Dim Vl As String
-        Dim Cd() As String = {"", "", ""}
+        Dim lngPOS As Long
+        Dim lng世代 As enm世代 = enm世代.前
+        Dim lng種類() As enm種類 = {enm種類.記号, enm種類.記号, enm種類.記号}
+        Dim str単語 As String
+        Dim str文字() As String = {"", "", ""}
         '' 設定クリア
-        Vl = ""
+        str単語 = ""
         ''初期設定
-        But = 0
+        lngPOS = 0
         ''文字の種類毎に分割
-        Cd(2) = Mid(strWRD, 1, 1)
-        ' Cd and Tyo hold the previous, current and next character. Tyo(1) starts with the first
-        ' character's class, so the first comparison never produces an empty leading word.
-        Tyo(2) = 種類判定(Cd(2))
-        Tyo(1) = Tyo(2)
-        For But = 1 To Len(strWRD)
+        str文字(2) = Mid(strWRD, 1, 1)
+        ' str文字 and lng種類 hold the previous, current and next character. lng種類(1) starts with
+        ' the first character's class, so the first comparison never produces an empty leading word.
+        lng種類(2) = 種類判定(str文字(2))
+        lng種類(1) = lng種類(2)
+        For lngPOS = 1 To Len(strWRD)
             ''世代を送る
-            For Gen = enm世代.前 To enm世代.現
-                Cd(Gen) = Cd(Gen + 1)
-                Tyo(Gen) = Tyo(Gen + 1)
-            Next Gen
+            For lng世代 = enm世代.前 To enm世代.現
+                str文字(lng世代) = str文字(lng世代 + 1)
+                lng種類(lng世代) = lng種類(lng世代 + 1)
+            Next lng世代
             ' Past the end Mid returns "", which 種類判定 classes as 記号.
-            Cd(2) = Mid(strWRD, But + 1, 1)
-            Tyo(2) = 種類判定(Cd(2))
+            str文字(2) = Mid(strWRD, lngPOS + 1, 1)
+            lng種類(2) = 種類判定(str文字(2))
             ' After kanji an iteration mark becomes 々. After kana it repeats the previous
             ' character, voiced for ヾ and ゞ. The substitute takes the previous character's class,
-            ' so it stays in that word, and moves into Cd(0), so a chain of marks keeps repeating it.
-            If (Tyo(0) = enm種類.漢字 Or Tyo(0) = enm種類.平仮名 Or Tyo(0) = enm種類.片仮名) And InStr("ヽヾゝゞ〃", Cd(1)) > 0 Then
+            ' so it stays in that word, and moves into str文字(0), so a chain of marks keeps repeating
+            ' it.
+            If (lng種類(0) = enm種類.漢字 Or lng種類(0) = enm種類.平仮名 Or lng種類(0) = enm種類.片仮名) And InStr("ヽヾゝゞ〃", str文字(1)) > 0 Then
                 Select Case True
-                    Case (Tyo(0) = enm種類.漢字)
-                        Cd(1) = "々"
-                    Case Cd(1) = "ヾ" Or Cd(1) = "ゞ"
-                        Cd(1) = 濁点追加(Tyo(0), Cd(0))
+                    Case (lng種類(0) = enm種類.漢字)
+                        str文字(1) = "々"
+                    Case str文字(1) = "ヾ" Or str文字(1) = "ゞ"
+                        str文字(1) = 濁点追加(lng種類(0), str文字(0))
                     Case Else
-                        Cd(1) = Cd(0)
+                        str文字(1) = str文字(0)
                 End Select
-                Tyo(1) = Tyo(0)
+                lng種類(1) = lng種類(0)
             Else
                 ''種類結合
-                種類結合(Tyo, Cd)
+                種類結合(lng種類, str文字)
             End If
-            ' 区切判定 may change Tyo(1). A long-vowel mark after kana therefore stays in the kana
-            ' run, and that class carries forward.
-            If 区切判定(Tyo(0), Tyo(1)) Then
-                Me.col種類.Add(Tyo(0))
-                Me.col単語.Add(半角変換(Vl, Tyo(0)))
+            ' 区切判定 may change lng種類(1). A long-vowel mark after kana therefore stays in the
+            ' kana run, and that class carries forward.
+            If 区切判定(lng種類(0), lng種類(1)) Then
+                Me.col種類.Add(lng種類(0))
+                Me.col単語.Add(半角変換(str単語, lng種類(0)))
                 col発音.Add("")
                 col品詞.Add(-1)
                 '品詞をどうするか
-                Vl = ""
+                str単語 = ""
             End If
-            Vl = Vl & Cd(1)
-        Next But
+            str単語 = str単語 & str文字(1)
+        Next lngPOS
         ' With empty input the loop does not run, and one empty word of class 記号 is added here.
-        Me.col種類.Add(Tyo(1))
-        Me.col単語.Add(半角変換(Vl, Tyo(1)))
+        Me.col種類.Add(lng種類(1))
+        Me.col単語.Add(半角変換(str単語, lng種類(1)))
         col発音.Add("")
         col品詞.Add(-1)
 
@@ -173,52 +172,51 @@ Public Class clsSTKSEP
 
     ''文字の結合
     Private Sub 種類結合(ByRef lng種類() As enm種類, ByVal str文字() As String)
-        Dim But As Long, Psh As enm種類, baa As Long, Lop As Long
-        Dim boo断 As Boolean
-        boo断 = False
-        Psh = enm種類.記号
+        Dim lng規則 As Long, lng結合 As enm種類, lng開始 As Long, lng位置 As Long
+        Dim bol一致 As Boolean
+        bol一致 = False
+        lng結合 = enm種類.記号
         ''初期設定
-        But = 0
+        lng規則 = 0
         ''ループカウント
-        Lop = 0
+        lng位置 = 0
         ''文字追加数
-        baa = 0
+        lng開始 = 0
         ' Only the first matching rule applies. When column 2 of a rule is empty, columns 0 and 1
         ' are matched against the current and next character instead.
-        For But = 0 To Me.col結合種(0).Count - 1
+        For lng規則 = 0 To Me.col結合種(0).Count - 1
             ''追加する間隔を調査
-            If Me.col結合種(2).Item(But) = "" Then
-                baa = 1
+            If Me.col結合種(2).Item(lng規則) = "" Then
+                lng開始 = 1
             Else
-                baa = 0
+                lng開始 = 0
             End If
-            For Lop = baa To 2
+            For lng位置 = lng開始 To 2
                 ''合成出来ない種類の場合ループ終了
-                If lng種類(Lop) <> Val(Me.col結合種(Lop - baa).Item(But)) Then
+                If lng種類(lng位置) <> Val(Me.col結合種(lng位置 - lng開始).Item(lng規則)) Then
                     Exit For
                 End If
-                Dim bol条件 As Boolean = True
                 ' A non-empty character list is written as ",a,b", and each character is searched
                 ' with a leading comma. An empty list accepts any character of the class.
-                If (Me.col結合単(Lop - baa).Item(But) = "") <> bol条件 Then
+                If Me.col結合単(lng位置 - lng開始).Item(lng規則) <> "" Then
                     ''当該文字の合成指定がないのは駄目
-                    If str文字(Lop) = "" = bol条件 Then
+                    If str文字(lng位置) = "" Then
                         Exit For
                     End If
-                    If InStr(Me.col結合単(Lop - baa).Item(But), "," & str文字(Lop)) > 0 <> bol条件 Then
+                    If InStr(Me.col結合単(lng位置 - lng開始).Item(lng規則), "," & str文字(lng位置)) = 0 Then
                         Exit For
                     End If
                 End If
-                Psh = Val(Me.col結合種(Lop - baa).Item(But))
+                lng結合 = Val(Me.col結合種(lng位置 - lng開始).Item(lng規則))
                 ' All positions matched, so the current character takes the next character's class
                 ' and the two stay in one run.
-                If Lop = 2 Then
-                    boo断 = True
-                    lng種類(1) = Psh
+                If lng位置 = 2 Then
+                    bol一致 = True
+                    lng種類(1) = lng結合
                 End If
-            Next Lop
-            If boo断 = True Then Exit For
-        Next But
+            Next lng位置
+            If bol一致 = True Then Exit For
+        Next lng規則
     End Sub
 
     Private Function 濁点追加(ByVal lng種類 As enm種類, ByVal str文字 As String) As String
@@ -246,11 +244,10 @@ Public Class clsSTKSEP
     ''区切り判定
     Private Function 区切判定(ByVal lng種類前 As enm種類, ByRef lng種類現 As enm種類) As Boolean
         区切判定 = False
-        Dim bol条件 As Boolean = True
         If (lng種類前 = enm種類.平仮名 Or lng種類前 = enm種類.片仮名) And
-            lng種類現 = enm種類.共通 = bol条件 Then
+            lng種類現 = enm種類.共通 Then
             lng種類現 = lng種類前
-        ElseIf lng種類前 <> lng種類現 = bol条件 Then
+        ElseIf lng種類前 <> lng種類現 Then
             区切判定 = True
         End If
         Return 区切判定
@@ -288,7 +285,6 @@ Public Class clsSTKSEP
         str結合 = ""
         col単語別 = New ArrayList
         col種類別 = New ArrayList
-        Dim iPos As Long = -10
         ' 種類分け always adds at least one word, and every branch here adds at least one entry, so
         ' col種類別(0) exists below.
         For lng単語 = 0 To Me.col単語.Count - 1
@@ -326,50 +322,50 @@ Public Class clsSTKSEP
     End Sub
 
     Private Function 通貨判定2(ByVal colBfTp As ArrayList, ByVal colBfWd As ArrayList, ByRef colAfTp As ArrayList, ByRef colAfWd As ArrayList, ByVal lngPOS As Long) As Boolean
-        Dim idx As Long, Len_ As Long, Str_ As String, Str1 As String
-        Str_ = ""
-        Str1 = ""
-        idx = 0
-        Len_ = 0
+        Dim lngIDX As Long, lng文字数 As Long, str読み As String, str文字 As String
+        str読み = ""
+        str文字 = ""
+        lngIDX = 0
+        lng文字数 = 0
         ' This handles a symbol run that holds a currency sign with no number after it. Each
         ' character becomes its own entry, and each sign is replaced by its reading in place.
         If colBfTp.Item(lngPOS) <> enm種類.記号 Or colBfWd.Item(lngPOS) = "" Then Return False
         '通貨単位の直前の文字で切る場合と一つ前の文字で切る場合
-        Len_ = Len(str通貨単位)
-        For idx = 1 To Len_
-            If InStr(colBfWd.Item(lngPOS), Mid(str通貨単位, idx, 1)) > 0 Then
+        lng文字数 = Len(str通貨単位)
+        For lngIDX = 1 To lng文字数
+            If InStr(colBfWd.Item(lngPOS), Mid(str通貨単位, lngIDX, 1)) > 0 Then
                 Exit For
             End If
         Next
-        If idx > Len_ Then
+        If lngIDX > lng文字数 Then
             '通貨単位で無い場合は終了
             Return False
         End If
 
         Dim col結合 As New ArrayList
         Dim col結合後 As ArrayList = New ArrayList
-        Len_ = Len(colBfWd.Item(lngPOS))
+        lng文字数 = Len(colBfWd.Item(lngPOS))
 
-        For idx = 1 To Len_
-            Str1 = Mid(colBfWd.Item(lngPOS), idx, 1)
-            If InStr(str通貨単位, Str1) = 0 Then
-                col結合後.Add(Str1)
+        For lngIDX = 1 To lng文字数
+            str文字 = Mid(colBfWd.Item(lngPOS), lngIDX, 1)
+            If InStr(str通貨単位, str文字) = 0 Then
+                col結合後.Add(str文字)
                 col結合.Add(colBfTp.Item(lngPOS))
             Else
-                Str_ = COL参照(col元字(0), col読み(0), Str1)
+                str読み = COL参照(col元字(0), col読み(0), str文字)
                 '音質は読みの第一文字で判定
-                col結合後.Add(Str_)
+                col結合後.Add(str読み)
                 ' The reading's class comes from its first character, so "ドル" counts as 片仮名 and
                 ' joins neighbouring katakana.
-                col結合.Add(種類判定(Left(Str_, 1)))
+                col結合.Add(種類判定(Left(str読み, 1)))
 
             End If
         Next
 
-        For idx = 0 To col結合後.Count - 1
-            colAfWd.Add(col結合後.Item(idx))
-            colAfTp.Add(col結合.Item(idx))
-        Next idx
+        For lngIDX = 0 To col結合後.Count - 1
+            colAfWd.Add(col結合後.Item(lngIDX))
+            colAfTp.Add(col結合.Item(lngIDX))
+        Next lngIDX
         Return True
     End Function
     ''後の判定からすると前から判定(通貨単位は当該文字から抽出)
@@ -378,26 +374,26 @@ Public Class clsSTKSEP
         ' is read before the unit. Characters before the sign stay as a separate entry ahead of
         ' the number. The empty check is needed because InStr with an empty search string returns
         ' 1.
-        Dim Pt As String = "", bak As String = "", tys As String = ""
+        Dim str通貨 As String = "", str前 As String = "", str読み As String = ""
         ''後ろに通貨単位があれば直前の文字を削除して分離
         If InStr(str通貨単位, Right(colBfWd.Item(lngPOS), 1)) = 0 _
             Or colBfWd.Item(lngPOS) = "" _
             Or GET数字(colBfTp, lngPOS + 1) <> enm種類.数字 = True Then
             Return False
         End If
-        bak = colBfWd.Item(lngPOS)
-        Pt = Right(bak, 1)
-        tys = COL参照(col元字(0), col読み(0), Pt)
+        str前 = colBfWd.Item(lngPOS)
+        str通貨 = Right(str前, 1)
+        str読み = COL参照(col元字(0), col読み(0), str通貨)
         '音質は読みの第一文字で判定
-        bak = Mid(bak, 1, Len(bak) - 1)
-        If bak <> "" Then
-            colAfWd.Add(bak)
+        str前 = Mid(str前, 1, Len(str前) - 1)
+        If str前 <> "" Then
+            colAfWd.Add(str前)
             colAfTp.Add(colBfTp.Item(lngPOS))
         End If
         colAfWd.Add(colBfWd.Item(lngPOS + 1))
         colAfTp.Add(colBfTp.Item(lngPOS + 1))
-        colAfWd.Add(tys)
-        colAfTp.Add(種類判定(Left(tys, 1)))
+        colAfWd.Add(str読み)
+        colAfTp.Add(種類判定(Left(str読み, 1)))
         ' lngPOS is ByRef, so the loop in 特殊置換 skips the number word consumed here.
         lngPOS += 1
         Return True
