@@ -198,8 +198,6 @@ Public Class clsSTKWAV
         Dim bytBUF() As Byte
         Dim i As Integer, j As Integer
 
-        Dim lngLEN As Long = 0
-
         ReDim Preserve bytBUF((UBound(bytWAV) - 44 + 1) * 2 * 5.5125 + 44)
 
         bytREC(22) = &H2         'チャンネル数
@@ -266,26 +264,26 @@ Public Class clsSTKWAV
         ' GetBytes of a Long returns eight bytes, and only the low four go into the 32-bit header
         ' field.
         bytBUF = BitConverter.GetBytes(lngBUF)
-        bytWAV(24) = bytBUF(0)
-        bytWAV(25) = bytBUF(1)
-        bytWAV(26) = bytBUF(2)
-        bytWAV(27) = bytBUF(3)
+        bytWAV(enmWAV.SMP_POS) = bytBUF(0)
+        bytWAV(enmWAV.SMP_POS + 1) = bytBUF(1)
+        bytWAV(enmWAV.SMP_POS + 2) = bytBUF(2)
+        bytWAV(enmWAV.SMP_POS + 3) = bytBUF(3)
 
         ' Byte rate is sample rate times 2 for mono 16-bit, so 4000 Hz gives 8000 bytes per
         ' second.
         lngBUF = lngBUF * 2
         bytBUF = BitConverter.GetBytes(lngBUF)
-        bytWAV(28) = bytBUF(0)
-        bytWAV(29) = bytBUF(1)
-        bytWAV(30) = bytBUF(2)
-        bytWAV(31) = bytBUF(3)
+        bytWAV(enmWAV.SPD_POS) = bytBUF(0)
+        bytWAV(enmWAV.SPD_POS + 1) = bytBUF(1)
+        bytWAV(enmWAV.SPD_POS + 2) = bytBUF(2)
+        bytWAV(enmWAV.SPD_POS + 3) = bytBUF(3)
 
         ' The recording header takes the same rate so the saved file plays at this speed.
-        For i = 24 To 27
+        For i = enmWAV.SMP_POS To enmWAV.SMP_POS + 3
             bytREC(i) = bytWAV(i)
         Next i
 
-        For i = 28 To 31
+        For i = enmWAV.SPD_POS To enmWAV.SPD_POS + 3
             bytREC(i) = bytWAV(i)
         Next i
 
@@ -302,7 +300,7 @@ Public Class clsSTKWAV
         ' DEF_VOLUME is unity gain, so the samples are left unchanged.
         If intVOL = enmWAV.DEF_VOLUME Then Exit Sub
 
-        For i = 44 To bytWAV.Length - 2 Step 2
+        For i = enmWAV.DAT_POS To bytWAV.Length - 2 Step 2
 
             shtBUF = BitConverter.ToInt16(bytWAV, i)
             ' Gain is intVOL / 20; sample 20000 at volume 30 becomes 30000, and at volume 40 it
@@ -328,7 +326,7 @@ Public Class clsSTKWAV
     'データ長を返す -----------------------------------------------------------------------------
     Private Function DATA_SIZE(ByVal bytBUF() As Byte) As Long
         ' Assumes a 44-byte header in front of the samples.
-        DATA_SIZE = bytBUF.Length - 44
+        DATA_SIZE = bytBUF.Length - enmWAV.DAT_POS
     End Function
 
     ''DLL参照**********************************************************************************
@@ -365,13 +363,11 @@ Public Class clsSTKWAV
 
         Dim lngSIZ As Integer = 0
         Dim shtSPD As Short
-        Dim strWRD As String = ""
 
         SYNTHE = False
         '行移動
         Call Dir移動()
 
-        strWRD = Me.strWRD
         ' The local shtSPD shadows the field, so the DLL gets at least MIN_SPEED; SetSPEED handles
         ' the rest.
         If Me.shtSPD < enmWAV.MIN_SPEED Then
@@ -477,9 +473,9 @@ Public Class clsSTKWAV
 
         '無音で加工 *************************************************************
         'データ部分のみコピー
-        For intIDX = 44 To bytWAV.Length - 1
+        For intIDX = enmWAV.DAT_POS To bytWAV.Length - 1
             ' Only samples are copied; the synthesized header is skipped.
-            bytREC(lngREC + intIDX - 44) = bytWAV(intIDX)
+            bytREC(lngREC + intIDX - enmWAV.DAT_POS) = bytWAV(intIDX)
         Next intIDX
 
         MAKE = True
@@ -591,7 +587,6 @@ Public Class clsSTKWAV
         Dim bytBUF() As Byte
         Dim i As Integer = 0
         Dim lngDAT As Integer = 0
-        Dim strFILE As String = ""
 
         'SAPIは直接セーブ 
         If lngVIC = clsSTKWAV.enmVIC.SAPI Then
@@ -611,14 +606,14 @@ Public Class clsSTKWAV
         lngDAT = bytREC.Length - 8
         bytBUF = BitConverter.GetBytes(lngDAT)
         For i = 0 To 3
-            bytREC(i + 4) = bytBUF(i)
+            bytREC(i + enmWAV.SIZ_POS) = bytBUF(i)
         Next i
 
         'データ総数(波形データ(byte))
         lngDAT = DATA_SIZE(bytREC)
         bytBUF = BitConverter.GetBytes(lngDAT)
         For i = 0 To 3
-            bytREC(i + 40) = bytBUF(i)
+            bytREC(i + enmWAV.LEN_POS) = bytBUF(i)
         Next i
 
         Call ファイル削除(strPTH)
