@@ -55,13 +55,13 @@ Public Class clsSTKINT
         End Get
     End Property
     '-------------------------------------------------------------------------------
-    ' 関数名  : 特殊発音 VER 1.00        :<496項目>
-    ' 機能    : 特殊な発音対応用(Word_Type=5,29,30,32)
+    ' 関数名  : 特殊発音 VER 1.00
+    ' 機能    : 特殊な発音対応用(サ行_する_名詞, 名詞, 連体詞, 接尾語_名詞)
     ' 返り値  : 特殊発音時はTrue
     '-------------------------------------------------------------------------------
     Private Function 特殊発音(ByVal lngTYP As Long) As Boolean
         Select Case lngTYP
-            Case 5, 29, 30, 32
+            Case clsSTKREV.enmPT.サ行_する_名詞, clsSTKREV.enmPT.名詞, clsSTKREV.enmPT.連体詞, clsSTKREV.enmPT.接尾語_名詞
                 Return True
 
             Case Else
@@ -70,14 +70,14 @@ Public Class clsSTKINT
         End Select
     End Function
     '-------------------------------------------------------------------------------
-    ' 関数名  : 発音判定 VER 1.00       :<497項目>
+    ' 関数名  : 発音判定 VER 1.00
     ' 機能    : 発音を整理して推測値を返す
     ' 返り値  : すべて完了した変換発音と元の空白部分が送られます
     '-------------------------------------------------------------------------------
     Public Function 発音判定(ByVal str発音 As String, ByVal str読み As String, ByVal str発音設定 As String, ByVal lngIDX As Long, ByVal lng現品詞 As Long) As String
-        Dim X As Long
+        Dim lng指定 As Long
         Dim lng長発 As Long
-        Dim nCOU As Long
+        Dim lng最終 As Long
         Dim lng長指 As Long
         Dim str分割 As String
         Dim str配列() As String
@@ -85,8 +85,8 @@ Public Class clsSTKINT
 
         str分割 = ""
         lng長指 = 0
-        X = 0
-        nCOU = 0
+        lng指定 = 0
+        lng最終 = 0
         lng長発 = 0
 
         lng長発 = Len(str読み)
@@ -120,22 +120,22 @@ Public Class clsSTKINT
         ' An entry holds dash-separated offsets, e.g. "2-4" for a five-character reading becomes "
         ' '  ' ".
         str配列 = Split(str配列(lngIDX), "-")
-        nCOU = UBound(str配列)
+        lng最終 = UBound(str配列)
         ' The last offset may lie past the reading, so the buffer is widened to that offset so the
         ' insert has room.
-        If lng長発 < Val(str配列(nCOU)) Then
-            str結果 = Space(CInt(Val(str配列(nCOU))))
+        If lng長発 < Val(str配列(lng最終)) Then
+            str結果 = Space(CInt(Val(str配列(lng最終))))
         End If
         ' Offsets are inserted from last to first so an insert does not shift the offsets still to
         ' come.
-        For X = nCOU To 0 Step -1
+        For lng指定 = lng最終 To 0 Step -1
             ' 情報の保存
-            lng長指 = CLng(Val(str配列(X)))
+            lng長指 = CLng(Val(str配列(lng指定)))
             '  新データ保存
-            If Len(str配列(X)) = 1 Then
+            If Len(str配列(lng指定)) = 1 Then
                 str分割 = "'"
             Else
-                str分割 = Right(str配列(X), 1)
+                str分割 = Right(str配列(lng指定), 1)
             End If
             ' データの順次更新
             str結果 = Mid(str結果, 1, lng長指) + str分割 + Mid(str結果, lng長指 + 1)
@@ -150,21 +150,21 @@ Public Class clsSTKINT
     ' 返り値  : 
     '-------------------------------------------------------------------------------
     Public Sub アクセント(ByVal lngIDX As Long)
-        Dim s文 As String = ""
+        Dim str単語 As String = ""
         bolCHG = False
         bol特殊 = False
         If bol抑揚 = False Then
             Exit Sub
         End If
         ' The text is kept to set Change by comparing it once the steps below have run.
-        s文 = objSEP(lngIDX)
+        str単語 = objSEP(lngIDX)
         ' 抑揚を解除
         アクセント追加(lngIDX, False)
         ' 修正を行う
         アクセント置換(lngIDX)
         ' 抑揚を設定
         アクセント追加(lngIDX, True)
-        bolCHG = (s文 <> objSEP(lngIDX))
+        bolCHG = (str単語 <> objSEP(lngIDX))
 
     End Sub
 
@@ -285,7 +285,7 @@ Public Class clsSTKINT
     End Function
 
     Public Sub New()
-        Dim sgrSTKINIT As IO.StreamReader
+        Dim objSTR As IO.StreamReader
         Dim strREAD As String
         Dim strAccent As String = ""
         strREAD = ""
@@ -305,9 +305,9 @@ Public Class clsSTKINT
         End If
         Try
             ' Encoding.Default reads the file in the system ANSI code page.
-            sgrSTKINIT = New IO.StreamReader(strAccent, System.Text.Encoding.Default)
-            Do While sgrSTKINIT.Peek() <> -1
-                strREAD = sgrSTKINIT.ReadLine()
+            objSTR = New IO.StreamReader(strAccent, System.Text.Encoding.Default)
+            Do While objSTR.Peek() <> -1
+                strREAD = objSTR.ReadLine()
                 ' 配列に書式に従って追加する
                 Dim data() As String  '  変数の定義
                 ' Each line needs five space-separated fields: number, part of speech, original,
@@ -319,7 +319,7 @@ Public Class clsSTKINT
                 col改文.Add(data(3))
                 col場所.Add(Val(data(4)))
             Loop
-            sgrSTKINIT.Close()
+            objSTR.Close()
         Catch ex As Exception
             Call メッセージ(ex.Message + vbCrLf + "発音ファイルの以下の行でエラーが発生しました。" + vbCrLf + vbCrLf + strREAD, Nothing, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End
