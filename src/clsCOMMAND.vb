@@ -12,8 +12,7 @@ Public Class clsCOMMAND
 
   Private Function GetCMD(ByVal str引数 As String) As String
     Dim intIND As Integer
-    Dim lngI As Long = 0L
-    Dim intLEN As Integer = 0I
+    Dim lngI As Long = 0
     Dim str設定内容 As String = ""
     Dim str設定値 As String = ""
     Dim str取出 As String = ""
@@ -25,22 +24,22 @@ Public Class clsCOMMAND
     ' path from options: "a.txt/s:120/w:hi" sets speed 120 and returns a.txt's text, then "hi".
     intIND = InStr(str引数, "/w:", CompareMethod.Text)
 
-    If (intIND = 0I) Then
+    If (intIND = 0) Then
       str処理 = str引数
     Else
-      str処理 = Mid(str引数, intIND + 3I)
+      str処理 = Mid(str引数, intIND + 3)
       If str処理 <> "" Then
         str設定内容 = str処理 & vbCrLf              '設定内容とする
       End If
-      str処理 = Mid(str引数, 1I, intIND - 1I)
+      str処理 = Mid(str引数, 1, intIND - 1)
     End If
 
     strCHAR = Split(str処理, "/")
 
     For lngI = 1 To UBound(strCHAR)
       ' Options match on their first two characters, ignoring case. Unknown options are skipped.
-      str取出 = LCase(Mid(strCHAR(lngI), 1I, 2I))
-      str設定値 = Mid(strCHAR(lngI), 3I)
+      str取出 = LCase(Mid(strCHAR(lngI), 1, 2))
+      str設定値 = Mid(strCHAR(lngI), 3)
 
       Select Case str取出
         Case "s:"
@@ -50,7 +49,7 @@ Public Class clsCOMMAND
           frm設定.lblW読音量.Text = Val(str設定値)
           frmメイン.音量設定()
         Case "t:"
-          frm設定.VOICE = CType(str設定値, Integer)
+          frm設定.VOICE = str設定値
         Case "r:"
           frmメイン.STKMAIN.RECORD = True
           frmメイン.STKMAIN.PATH = str設定値
@@ -58,7 +57,7 @@ Public Class clsCOMMAND
     Next
 
     ' Split always returns at least one element, so strCHAR(0) exists even for empty input.
-    If Trim(strCHAR(0I)) <> "" AndAlso テキスト読込(strCHAR(0I), str読込, "Shift_JIS") Then
+    If Trim(strCHAR(0)) <> "" AndAlso テキスト読込(strCHAR(0), str読込, "Shift_JIS") Then
       str設定内容 = str読込 & str設定内容
     End If
 
@@ -69,19 +68,19 @@ Public Class clsCOMMAND
     Dim str処理 As String = ""
     Dim str元 As String = ""
     Dim str備考 As String = ""
-    Dim int判定 As Integer = 0I
+    Dim int判定 As Integer = 0
 
-    If colCMD.Count = 0I Then
+    If colCMD.Count = 0 Then
       Return False
     End If
 
     ' Pass 0 looks only at the oldest command. Pass 1 lets the newest one jump the queue if it
     ' ends in "_now".
-    For int判定 = 0I To 1I
-      If int判定 = 0I Then
-        str元 = colCMD.Item(0I)
+    For int判定 = 0 To 1
+      If int判定 = 0 Then
+        str元 = colCMD.Item(0)
       Else
-        str元 = colCMD.Item(colCMD.Count - 1I)
+        str元 = colCMD.Item(colCMD.Count - 1)
         str備考 = "_now"
       End If
 
@@ -117,7 +116,7 @@ Public Class clsCOMMAND
         Case "/close" & str備考, "/close2" & str備考
           ' Plain close waits until playback is off, while "_now" closes at once. The timer stops
           ' first so it cannot fire during Close.
-          If frmメイン.chk再生.Checked = False Or int判定 = 1I Then
+          If frmメイン.chk再生.Checked = False Or int判定 = 1 Then
             frmメイン.timCMD.Enabled = False
             colCMD.Remove(str元)
             frm設定.WRITE = (str処理 = "/close" & str備考)
@@ -145,11 +144,11 @@ Public Class clsCOMMAND
       Return
     End If
 
-    If colCMD.Count = 0I Then
+    If colCMD.Count = 0 Then
       Return
     End If
 
-    str読込 = CType(colCMD.Item(0I), String)
+    str読込 = colCMD.Item(0)
 
     If frm設定.chkFILE.Checked = True Then
       str処理 = GetCMD(str読込)

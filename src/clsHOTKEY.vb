@@ -1,15 +1,15 @@
 Public Class clsHOTKEY
-  Private Const WM_USER As Integer = &H400I
-  Private Const WM_HOTKEY = &H312I
+  Private Const WM_USER As Integer = &H400
+  Private Const WM_HOTKEY = &H312
   Private colID As New ArrayList
   Private ptrFORM As IntPtr
 
   Enum enmキー
-    MOD_ALT = &H1I
-    MOD_CONTROL = &H2I
-    MOD_SHIFT = &H4I
-    MOD_WIN = &H8I
-    WM_HOTKEY = 786I
+    MOD_ALT = &H1
+    MOD_CONTROL = &H2
+    MOD_SHIFT = &H4
+    MOD_WIN = &H8
+    WM_HOTKEY = 786
   End Enum
 
   ' WndProc's return value: the index of the hotkey in registration order.
@@ -26,7 +26,7 @@ Public Class clsHOTKEY
   
   Public WriteOnly Property FORM_HANDLE() As Object
     Set(ByVal Value As Object)
-      ptrFORM = CType(Value, IntPtr)
+      ptrFORM = Value
     End Set
   End Property
 
@@ -34,12 +34,12 @@ Public Class clsHOTKEY
     ' IDs start at WM_USER + 1 (&H401) and count up, and the list is never cleared, so every
     ' registration gets a new ID.
     colID.Add(colID.Count + WM_USER + 1)
-    RegisterHotKey(ptrFORM, CType(colID(colID.Count - 1), Integer), intKEY, vkキー)
+    RegisterHotKey(ptrFORM, colID(colID.Count - 1), intKEY, vkキー)
   End Sub
 
   Public Sub UnRegistKEY()
-    For i As Integer = 0I To colID.Count - 1I
-      UnregisterHotKey(ptrFORM, CType(colID(i), Integer))
+    For i As Integer = 0 To colID.Count - 1
+      UnregisterHotKey(ptrFORM, colID(i))
     Next
   End Sub
 
@@ -48,12 +48,12 @@ Public Class clsHOTKEY
   ''' </summary>
   Public Function WndProc(ByRef m As Windows.Forms.Message) As Integer
     If m.Msg <> WM_HOTKEY Then
-      Return -1I
+      Return -1
     End If
     ' m is ByRef, so the caller sees message 0 once a hotkey is handled here.
-    m.Msg = &H0I
+    m.Msg = &H0
 
-    For i As Integer = 0I To colID.Count - 1I
+    For i As Integer = 0 To colID.Count - 1
       If m.WParam.ToInt32 = colID.Item(i) Then
         Return i
       End If
