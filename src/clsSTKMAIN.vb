@@ -553,7 +553,7 @@ Partial Public Class clsSTKMAIN
                         ' The lookup string holds the nine full-size kana twice, lined up with the
                         ' nine small hiragana and then the nine small katakana, so "ャ" (position
                         ' 15) becomes "や".
-                        str1確認 = str1確認 & Mid("あいうえおやゆよわあいうえおやゆよわ", lng2行, 1)
+                        str1確認 = str1確認 & Mid(str置換 & str置換, lng2行, 1)
 
                     End If
                 Case InStr(str確認H(0) & str確認K(0) & str確認1, str1文字) > 0
