@@ -243,46 +243,44 @@ Public Class clsSTKREV
     Private Function 読み判定(ByVal lngPOS As Long, ByVal str比較() As String, ByVal bol接頭() As Boolean, ByVal bol接尾() As Boolean) As String
         Dim bolFLG As Boolean = False
         Dim lngPT As Long = 0
-        Dim lngPOS2() As enmPT
-        Dim lngPOS3() As String
+        Dim lngPRT() As enmPT
+        Dim strRET() As String
         Dim strBUF() As String
-        Dim lngRES As enmPT
 
         strBUF = Split(col品詞.Item(lngPOS), ",")
-        lngPOS3 = Split(col読み.Item(lngPOS), ",")
-        ReDim lngPOS2(UBound(strBUF))
+        strRET = Split(col読み.Item(lngPOS), ",")
+        ReDim lngPRT(UBound(strBUF))
         For lngPT = LBound(strBUF) To UBound(strBUF)
-            lngPOS2(lngPT) = Val(strBUF(lngPT))
+            lngPRT(lngPT) = Val(strBUF(lngPT))
             ' strBUF is reused to hold each class's ending characters for the InStr checks.
             ' Classes without a list get "", which never matches.
-            strBUF(lngPT) = 活用(lngPOS2(lngPT))
+            strBUF(lngPT) = 活用(lngPRT(lngPT))
         Next
 
         If InStr(col読み.Item(lngPOS), ",") = 0 Then
             '一つしかない場合
-            Return 判定結果(0, lngPOS3, lngPOS2, lngPOS)
+            Return 判定結果(0, strRET, lngPRT, lngPOS)
         End If
         bolFLG = False
         ' -1 is not an enmPT member, so this holds only when a caller stores it through 品詞.
         If bol接尾(0) And (lng品詞 = -1) And _
            ((lng種類(0) = clsSTKSEP.enm種類.数字) Or (lng種類(0) = clsSTKSEP.enm種類.片仮名) Or (lng種類(0) = clsSTKSEP.enm種類.英字)) Then
             For lngPT = LBound(strBUF) To UBound(strBUF)
-                lngRES = lngPOS2(lngPT)
-                Select Case lngRES
+                Select Case lngPRT(lngPT)
                     Case enmPT.接尾語_名詞
                         bolFLG = True
                     Case enmPT.数詞
                         bolFLG = lng種類(0) = clsSTKSEP.enm種類.数字
                 End Select
                 If bolFLG Then
-                    Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                    Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
                 End If
             Next
         End If
         If bol接頭(1) And (lng種類(2) = clsSTKSEP.enm種類.片仮名) Then
             For lngPT = LBound(strBUF) To UBound(strBUF)
-                If lngPOS2(lngPT) = enmPT.接頭語_名詞 Then
-                    Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                If lngPRT(lngPT) = enmPT.接頭語_名詞 Then
+                    Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
                 End If
             Next
         End If
@@ -290,110 +288,110 @@ Public Class clsSTKREV
             If bol接頭(0) = False Then
                 Exit For
             End If
-            If lngPOS2(lngPT) = enmPT.接頭語_名詞 Then
-                Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+            If lngPRT(lngPT) = enmPT.接頭語_名詞 Then
+                Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
             End If
         Next
         Select Case lng品詞
             Case enmPT.連体詞, enmPT.形容動詞_たる, enmPT.形容動詞_名詞, enmPT.形容動詞, enmPT.形容詞
                 For lngPT = LBound(strBUF) To UBound(strBUF)
-                    If lngPOS2(lngPT) = enmPT.接尾辞A Then
+                    If lngPRT(lngPT) = enmPT.接尾辞A Then
                         Exit For
                     End If
                 Next
                 ' A For loop that ends without Exit For leaves lngPT at UBound + 1, so this test
                 ' means a match was found.
                 If lngPT <= UBound(strBUF) Then
-                    Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                    Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
                 End If
         End Select
         If str比較(1) = "" Then
             Select Case lng品詞
                 Case enmPT.サ行_する_名詞, enmPT.ザ行_ずる, enmPT.サ行_する
                     For lngPT = LBound(strBUF) To UBound(strBUF)
-                        If lngPOS2(lngPT) = enmPT.接尾辞B Then
+                        If lngPRT(lngPT) = enmPT.接尾辞B Then
                             Exit For
                         End If
                     Next
                     If lngPT <= UBound(strBUF) Then
-                        Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                        Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
                     End If
             End Select
         Else
             For lngPT = LBound(strBUF) To UBound(strBUF)
-                If (lngPOS2(lngPT) = enmPT.接尾辞B) And (InStr(strBUF(lngPT), str比較(1)) > 0) Then
+                If (lngPRT(lngPT) = enmPT.接尾辞B) And (InStr(strBUF(lngPT), str比較(1)) > 0) Then
                     Exit For
                 End If
             Next
             If lngPT <= UBound(strBUF) Then
-                Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
             End If
         End If
         If str比較(1) <> "" Then
             For lngPT = LBound(strBUF) To UBound(strBUF)
-                If (lngPOS2(lngPT) = enmPT.接尾辞A) And (InStr(strBUF(lngPT), str比較(1)) > 0) Then
+                If (lngPRT(lngPT) = enmPT.接尾辞A) And (InStr(strBUF(lngPT), str比較(1)) > 0) Then
                     Exit For
                 End If
             Next
             If lngPT <= UBound(strBUF) Then
-                Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
             End If
         End If
         Select Case lng品詞
             Case enmPT.地名, enmPT.名詞, enmPT.人名_地名
                 For lngPT = LBound(strBUF) To UBound(strBUF)
-                    If lngPOS2(lngPT) = enmPT.接尾辞C Then
+                    If lngPRT(lngPT) = enmPT.接尾辞C Then
                         Exit For
                     End If
                 Next
                 If lngPT <= UBound(strBUF) Then
-                    Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                    Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
                 End If
         End Select
         ' For example, a next character of "っ" matches the endings of カ行五段, タ行五段, ラ行五段 and ワ行五段,
         ' and the first such entry wins.
         If str比較(0) <> "" Then
             For lngPT = LBound(strBUF) To UBound(strBUF)
-                If (lngPOS2(lngPT) <> enmPT.接尾辞A) And (lngPOS2(lngPT) <> enmPT.接尾辞B) And (InStr(strBUF(lngPT), str比較(0)) > 0) Then
+                If (lngPRT(lngPT) <> enmPT.接尾辞A) And (lngPRT(lngPT) <> enmPT.接尾辞B) And (InStr(strBUF(lngPT), str比較(0)) > 0) Then
                     Exit For
                 End If
             Next
             If lngPT <= UBound(strBUF) Then
-                Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
             End If
         End If
         bolFLG = False
         For lngPT = LBound(strBUF) To UBound(strBUF)
             Select Case lng品詞
                 Case enmPT.人名_地名, enmPT.地名
-                    bolFLG = (lngPOS2(lngPT) = enmPT.地名) Or (lngPOS2(lngPT) = enmPT.人名_地名)
+                    bolFLG = (lngPRT(lngPT) = enmPT.地名) Or (lngPRT(lngPT) = enmPT.人名_地名)
             End Select
             If bolFLG Then
-                Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
             End If
         Next
         If bol接尾(1) Then
             For lngPT = LBound(strBUF) To UBound(strBUF)
-                Select Case lngPOS2(lngPT)
+                Select Case lngPRT(lngPT)
                     Case enmPT.接尾語_する
-                        Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                        Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
                 End Select
             Next
             For lngPT = LBound(strBUF) To UBound(strBUF)
-                Select Case lngPOS2(lngPT)
+                Select Case lngPRT(lngPT)
                     Case enmPT.接尾語_名詞
-                        Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                        Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
                 End Select
             Next
         End If
         For lngPT = LBound(strBUF) To UBound(strBUF)
-            Select Case lngPOS2(lngPT)
+            Select Case lngPRT(lngPT)
                 Case enmPT.連体詞, enmPT.単漢字, enmPT.副詞, enmPT.固有名詞, enmPT.名詞, enmPT.数詞, enmPT.サ行_する_名詞, enmPT.形容動詞_名詞, enmPT.一動幹, enmPT.接続詞_感動詞, enmPT.形容動詞化接尾語
-                    Return 判定結果(lngPT, lngPOS3, lngPOS2, lngPOS)
+                    Return 判定結果(lngPT, strRET, lngPRT, lngPOS)
             End Select
         Next
         ' No rule fits, so the first reading is used.
-        Return 判定結果(0, lngPOS3, lngPOS2, lngPOS)
+        Return 判定結果(0, strRET, lngPRT, lngPOS)
     End Function
 
     Private Function 判定結果(ByVal lngHIT As Long, ByVal strRET() As String, ByVal lngPRT() As enmPT, ByVal lngPOS As Long) As String
