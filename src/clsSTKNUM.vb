@@ -68,7 +68,7 @@ Public Class clsSTKNUM
                        ByVal lngPOS As Long)
 
         Dim bol単位 As Boolean = False
-        Dim blo棒読 As Boolean = False
+        Dim bol棒読 As Boolean = False
         Dim lng濁音 As enm濁音 = enm濁音.無無無
         Dim lng読替 As enm読替 = enm読替.他行
 
@@ -78,13 +78,13 @@ Public Class clsSTKNUM
         bol単位 = 単位変換(strBfWd, strAfWd, lng濁音)
         ' Digit mode needs no counter and the number within five positions after the keyword
         ' position.
-        blo棒読 = Not bol単位 And (lng棒読 < lngPOS And lngPOS <= lng棒読 + 5) And lng棒読 <> 0
+        bol棒読 = Not bol単位 And (lng棒読 < lngPOS And lngPOS <= lng棒読 + 5) And lng棒読 <> 0
 
         If bol単位 Then
             lng読替 = 最終桁読替(strBfWd, strAfWd)
         End If
 
-        strAfNm = 数字変換(strBfNm, lng読替, blo棒読)
+        strAfNm = 数字変換(strBfNm, lng読替, bol棒読)
         strAfWd = 単位読替(strBfNm, strAfWd, lng濁音)
         ' Cleared on every call, so a keyword affects only the next number.
         lng棒読 = 0
@@ -128,7 +128,7 @@ Public Class clsSTKNUM
                               ByRef lng濁音 As enm濁音) As Boolean
 
         Dim i As Integer
-        Dim str待機 As String = ""
+        Dim str単位 As String = ""
 
         i = 0
         strAFTW = strBEFW
@@ -138,10 +138,10 @@ Public Class clsSTKNUM
         Dim strSPLIT() As String
         For i = 0 To col情報.Count - 1
             strSPLIT = col情報.GetValues(i)
-            str待機 = strSPLIT(enm項目.単位)
-            If str待機 = Mid(strBEFW, 1, Len(str待機)) Then
+            str単位 = strSPLIT(enm項目.単位)
+            If str単位 = Mid(strBEFW, 1, Len(str単位)) Then
                 If strSPLIT(enm項目.読み) <> "" Then
-                    strAFTW = strSPLIT(enm項目.読み) & Mid(strBEFW, Len(str待機) + 1)
+                    strAFTW = strSPLIT(enm項目.読み) & Mid(strBEFW, Len(str単位) + 1)
                 End If
                 ' A non-numeric code gives 0, leaving the counter unchanged.
                 lng濁音 = CInt(Val(strSPLIT(enm項目.濁点)))
@@ -161,7 +161,7 @@ Public Class clsSTKNUM
 
         Dim i As Long = 0
         Dim j As Long = 0
-        Dim lng4 As Long = 0
+        Dim lng桁 As Long = 0
         Dim strR数字 As String = ""
         Dim strSPLIT() As String
         Dim str英数 As String = ""
@@ -195,13 +195,13 @@ Public Class clsSTKNUM
         'ここから読替
         '下位桁から判断
         For i = Len(strSPLIT(0)) To 1 Step -1
-            lng4 = lng4 + 1
+            lng桁 = lng桁 + 1
 
             ' A breath mark goes before the last three characters and then before every four more,
             ' e.g. "1234567" reads いちにーさんよん,ごろくなな.
-            If (bol小数 Or bol棒読数) And lng4 = 4 Then
+            If (bol小数 Or bol棒読数) And lng桁 = 4 Then
                 strR数字 = str息継 & strR数字
-                lng4 = 0
+                lng桁 = 0
             End If
 
             str英数 = Mid(strSPLIT(0), i, 1)
@@ -210,11 +210,11 @@ Public Class clsSTKNUM
                 Case bol小数
                 Case bol棒読数
                     '１桁目
-                Case lng4 = 1
+                Case lng桁 = 1
                     If str英数 <> "0" Then
                         bol0 = False
                     End If
-                Case lng4 = 2
+                Case lng桁 = 2
                     Select Case True
                         Case str英数 = "0"
                         ' bol0 is set at the point and cleared by a nonzero ones digit, so "10.5"
@@ -229,7 +229,7 @@ Public Class clsSTKNUM
                         Case Else : strR数字 = "じゅう" & strR数字
                     End Select
                         bol0 = False
-                Case lng4 = 3
+                Case lng桁 = 3
                     Select Case True
                         Case str英数 = "0"
                         ' Voiced by the hundreds digit: 300 gives さんびゃっ, 600 ろっぴゃっ.
@@ -237,9 +237,9 @@ Public Class clsSTKNUM
                             strR数字 = 単位読替(str英数, "ひゃっ", enm濁音.無全半)
                         Case Else : strR数字 = 単位読替(str英数, "ひゃく", enm濁音.無全半) & strR数字
                     End Select
-                Case lng4 = 4
+                Case lng桁 = 4
                     If str英数 <> "0" Then strR数字 = 単位読替(str英数, "せん", enm濁音.無全無) & strR数字
-                Case lng4 = 5
+                Case lng桁 = 5
                     ' A unit name is added only if its four-digit group is not all zero, so
                     ' 100000000 reads いちおく without まん.
                     Select Case True
@@ -252,7 +252,7 @@ Public Class clsSTKNUM
                     End Select
                         j = j + 1
                         ' This digit is then read as the ones digit of the new group.
-                        lng4 = 1
+                        lng桁 = 1
 
             End Select
 
@@ -266,9 +266,9 @@ Public Class clsSTKNUM
                         Case (lng読替 = enm読替.カハ行 Or _
                               lng読替 = enm読替.サタ行) And strR数字 = ""
                             strR数字 = "いっ"
-                        Case lng4 = 4 And Not bol小数 And Not bol棒読数
+                        Case lng桁 = 4 And Not bol小数 And Not bol棒読数
                             strR数字 = "いっ" & strR数字
-                        Case lng4 = 0, lng4 = 1, bol小数, bol棒読数
+                        Case lng桁 = 0, lng桁 = 1, bol小数, bol棒読数
                             strR数字 = "いち" & strR数字
                     End Select
                 Case "2"
@@ -304,7 +304,7 @@ Public Class clsSTKNUM
                         Case lng読替 = enm読替.つ And strR数字 = ""
                             strR数字 = "むっ"
                         Case lng読替 = enm読替.カハ行 And strR数字 = "", _
-                             lng4 = 3
+                             lng桁 = 3
                             strR数字 = "ろっ" & strR数字
                         Case Else : strR数字 = "ろく" & strR数字
                     End Select
@@ -317,7 +317,7 @@ Public Class clsSTKNUM
                             strR数字 = "やっ"
                         Case (lng読替 = enm読替.カハ行 Or _
                                lng読替 = enm読替.サタ行) And strR数字 = "", _
-                             lng4 = 3, lng4 = 4
+                             lng桁 = 3, lng桁 = 4
                             strR数字 = "はっ" & strR数字
                         Case Else : strR数字 = "はち" & strR数字
                     End Select
@@ -335,7 +335,7 @@ Public Class clsSTKNUM
                     strR数字 = "てん," & strR数字
                     bol0 = True
                     bol小数 = False
-                    lng4 = 0
+                    lng桁 = 0
 
             End Select
         Next i
@@ -363,7 +363,7 @@ Public Class clsSTKNUM
                               ByVal lng濁音 As enm濁音) As String
 
         Dim lng濁 As Long = 0
-        Dim str待機 As String = ""
+        Dim str末尾 As String = ""
         Dim str先頭 As String = ""
 
         If lng濁音 = enm濁音.無無無 Then Return str単位
@@ -374,16 +374,16 @@ Public Class clsSTKNUM
             ' A single digit or a decimal uses only its last character, and a lone 0 changes
             ' nothing.
             Case Len(str数字) = 1, bol小数有
-                str待機 = Right(str数字, 1)
+                str末尾 = Right(str数字, 1)
 
-                If str待機 = "0" Then str待機 = ""
+                If str末尾 = "0" Then str末尾 = ""
             Case Else
                 ' Takes the longest all-zero tail of up to four digits, else the last digit:
                 ' "1000" gives "000", "100" gives "00", "10" gives "0".
                 For lng濁 = 4 To 1 Step -1
-                    str待機 = Right(str数字, lng濁)
+                    str末尾 = Right(str数字, lng濁)
 
-                    If str待機 = New String("0"c, CInt(lng濁)) _
+                    If str末尾 = New String("0"c, CInt(lng濁)) _
                     Or lng濁 = 1 Then
                         Exit For
                     End If
@@ -394,7 +394,7 @@ Public Class clsSTKNUM
         ' 半全半 voices after 000 or 0000; both 半 codes give the semi-voiced form after a number
         ' ending in 1, 10 or 100; 3 voices, or gives semi-voiced under 半半半; 6 and 8 give
         ' semi-voiced except under 無全無.
-        Select Case str待機
+        Select Case str末尾
             Case "0000", "000"
                 If lng濁音 = enm濁音.半全半 Then lng濁 = 1
             Case "1", "0", "00"
