@@ -61,15 +61,13 @@ Public Class clsVERUP
         Dim i As Integer = 0
         Dim lngPOS1 As Integer = 0
         Dim lngPOS2 As Integer = 0
-        Dim strBUF As String = ""
         Dim strBUF2 As String = ""
 
-        strBUF = Me.strBUF
         Dim Lst() As String = Split(strBUF, vbCrLf)
 
         '文章 **********************************************************************************
         '1以下は初期ver
-        If Val(strOLD) < 1# Then
+        If Val(strOLD) < 1 Then
 
             '更新前の名前******************************************************************************************************************
             strBUF2 = "1" & vbTab
@@ -87,7 +85,7 @@ Public Class clsVERUP
         End If
 
         ' Runs after the block above, so that block's double tab is reduced to one here.
-        If Val(strOLD) < 4# Then
+        If Val(strOLD) < 4 Then
 
             'リスト更新******************************************************************************************************************
             For lngPOS1 = 0 To UBound(Lst)
@@ -135,8 +133,6 @@ Public Class clsVERUP
 
         '連続改行を削除**********************************************************************************
         strBUF = 連続文字圧縮(strBUF, vbCrLf, vbCrLf)
-
-        Me.strBUF = strBUF
 
     End Sub
 
