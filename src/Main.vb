@@ -82,11 +82,11 @@ Public Class frmメイン
         trk速度.Width = trk音量.Width
     End Sub
 
-    Private Function サイズ(ByVal arg1 As Integer, ByVal arg2 As Integer) As Integer
-        If arg2 > 0 Then
-            サイズ = arg2
+    Private Function サイズ(ByVal intOLD As Integer, ByVal intNEW As Integer) As Integer
+        If intNEW > 0 Then
+            サイズ = intNEW
         Else
-            サイズ = arg1
+            サイズ = intOLD
         End If
     End Function
 
@@ -285,7 +285,6 @@ Public Class frmメイン
         '   変数
         Dim lngERR As Long = 0
         Dim lngLOOP As Long = 0
-        Dim lngCNT As Long = 0
         Dim strTXT As String = ""
         Dim strTXT文章() As String
         '   文章

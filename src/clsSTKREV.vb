@@ -123,9 +123,9 @@ Public Class clsSTKREV
         End Set
     End Property
 
-    Default Public WriteOnly Property 種類(ByVal arg As Long) As clsSTKSEP.enm種類
+    Default Public WriteOnly Property 種類(ByVal lngIDX As Long) As clsSTKSEP.enm種類
         Set(ByVal Value As clsSTKSEP.enm種類)
-            lng種類(arg) = Value
+            lng種類(lngIDX) = Value
         End Set
     End Property
 
@@ -403,9 +403,9 @@ Public Class clsSTKREV
         Return strRET(lngHIT)
     End Function
 
-    Private ReadOnly Property 活用(ByVal arg As enmPT) As String
+    Private ReadOnly Property 活用(ByVal lngPRT As enmPT) As String
         Get
-            Select Case arg
+            Select Case lngPRT
                 Case enmPT.タ行五段
                     Return "た,ち,つ,て,と,っ"
                 Case enmPT.ナ行五段

@@ -116,13 +116,13 @@ Public Class clsSTKWAV
         Get
             VOICE = lngVIC
         End Get
-        Set(ByVal enmVIC As enmVIC)
+        Set(ByVal VALUE As enmVIC)
             ' CANCEL picks its stop path from lngVIC, so it has to run before the new voice is
             ' stored.
-            If lngVIC <> clsSTKWAV.enmVIC.女性1 And lngVIC <> enmVIC Then
+            If lngVIC <> clsSTKWAV.enmVIC.女性1 And lngVIC <> VALUE Then
                 Call CANCEL()
             End If
-            lngVIC = enmVIC
+            lngVIC = VALUE
         End Set
     End Property
 

@@ -147,16 +147,16 @@ Public Class frm設定
         End Select
     End Sub
 
-    Private Sub txt読み_KeyPress1(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txt読み.KeyPress
+    Private Sub txt読み_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txt読み.KeyPress
         If よみがな確認(e.KeyChar) = False Then
             e.Handled = True
         End If
     End Sub
 
-    Private Sub 読み追加(ByVal arg As Integer)
+    Private Sub 読み追加(ByVal intIDX As Integer)
         ' Tabs are stripped because an entry is stored as reading, word and flag, separated by
         ' tabs.
-        lst単語.Items.Insert(arg, Replace(txt読み.Text, vbTab, "", 1, , vbBinaryCompare) & vbTab & _
+        lst単語.Items.Insert(intIDX, Replace(txt読み.Text, vbTab, "", 1, , vbBinaryCompare) & vbTab & _
                                   Replace(txt単語.Text, vbTab, "", 1, , vbBinaryCompare) & vbTab & _
                                   chk全半角.Checked)
 
@@ -166,12 +166,12 @@ Public Class frm設定
 
     End Sub
 
-    Private Sub 読み削除(ByVal arg As Integer)
-        lst単語.Items.RemoveAt(arg)
+    Private Sub 読み削除(ByVal intIDX As Integer)
+        lst単語.Items.RemoveAt(intIDX)
     End Sub
 
-    Private Function よみがな確認(ByVal arg As String) As Boolean
-        Select Case arg
+    Private Function よみがな確認(ByVal strCHR As String) As Boolean
+        Select Case strCHR
             ' Backspace is allowed so the box can still be edited. Any other character returns
             ' False.
             Case "あ" To "ん", "ぁ", "ー", "、", "。", "？", "！", ",", Chr(&H8)    'ｳｧﾝをぁんとする
@@ -216,10 +216,10 @@ Public Class frm設定
         If lst単語.SelectedIndex < 0 Then Exit Sub
         ' The two extra tabs guarantee at least three fields, even for an entry with fewer
         ' columns.
-        Dim s() As String = Split(lst単語.Text & vbTab & vbTab, vbTab)
-        txt読み.Text = s(0)
-        txt単語.Text = s(1)
-        chk全半角.Checked = CBoolX(s(2))
+        Dim strTMP() As String = Split(lst単語.Text & vbTab & vbTab, vbTab)
+        txt読み.Text = strTMP(0)
+        txt単語.Text = strTMP(1)
+        chk全半角.Checked = CBoolX(strTMP(2))
     End Sub
 
     Public Sub New()

@@ -51,7 +51,6 @@ Module mod標準
     'ダイアログ表示対応フォーカス取得
     Private Delegate Function FocusDelegate() As Boolean
     Public Sub フォーカス(ByVal sender As Object, Optional ByVal e As System.EventArgs = Nothing)
-        Dim obj As Object = sender
         ' With no active form of this application, focus is left as it is.
         If Form.ActiveForm Is Nothing Then        'ダイアログ表示中ではない(＝通常時)
             Exit Sub
@@ -62,7 +61,7 @@ Module mod標準
         'よって、フォーカスが渡らないからエラーは面倒なので発生させなくてよい
 
         'サブスレッドからのアクセス
-        obj.Invoke(New FocusDelegate(AddressOf obj.Focus))
+        sender.Invoke(New FocusDelegate(AddressOf sender.Focus))
     End Sub
 
 
