@@ -264,13 +264,13 @@ Partial Public Class clsSTKMAIN
     ' 機能   : 待機処理
 
     Private Sub 待機処理(ByVal lngWAIT As Long)
-        Dim lng0 As Long
+        Dim lng時間 As Long
 
-        lng0 = 0
+        lng時間 = 0
 
         ' Each 50 ms step raises Wait and pumps the message queue. Handlers may therefore call
         ' PAUSE, CANCEL or property setters while speech is running.
-        Do Until 時間経過(lng0, lngWAIT) = True
+        Do Until 時間経過(lng時間, lngWAIT) = True
             RaiseEvent Wait()
 
             Sleep(50)
